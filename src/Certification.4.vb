@@ -644,6 +644,4 @@ Partial Public Class Certification
 
     End Sub
 
-    Private Property WICStatusWithCertificationTermEffectiveDate As Generic.Dictionary(Of Guid, DateTimeOffset)
-
 End Class

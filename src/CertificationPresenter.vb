@@ -1349,7 +1349,7 @@ Public Class CertificationPresenter
     ''' The message gets one substitution, "Interview" by default. With confirmation False only an
     ''' OK button is shown, so the result is always False.
     ''' </summary>
-    Public Function GetConfirmation(ByVal errorcode As String, ByVal confirmation As Boolean, Optional ByVal substituteText As String = Nothing) As Boolean
+    Public Function GetConfirmation(ByVal errorcode As String, Optional ByVal confirmation As Boolean = False, Optional ByVal substituteText As String = Nothing) As Boolean
         Dim errorservice As IErrorMessageService = Me.WorkItem.Services.Get(Of IErrorMessageService)(True)
         Dim errormsg As cErrorMessage = errorservice.GetErrorMessage(CInt(errorcode))
         If substituteText IsNot Nothing Then
@@ -1734,7 +1734,7 @@ Public Class CertificationPresenter
                                 certReq.BFActionCode = participant.CurrentInterviewChild.BFActionCd
 
                                 ''Collect all the Records within Range into certReq.BFActionCodeWithInDays
-                                participant.cInterviewChildList.SortList("RecordedDt", ComponentModel.ListSortDirection.Descending)
+                                participant.cInterviewChildList.SortList("RecordedDt", System.ComponentModel.ListSortDirection.Descending)
                                 For Each ichild As cInterviewChild In participant.cInterviewChildList
                                     ' Breastfeeding action codes from interviews recorded within
                                     ' BreastFeedingMaxDays are concatenated, newest first after
@@ -1752,7 +1752,7 @@ Public Class CertificationPresenter
                                 certReq.BFActionCode = participant.CurrentInterviewInfant.BFActionCd
 
                                 ''Collect all the Records within Range into certReq.BFActionCodeWithInDays
-                                participant.cInterviewInfantList.SortList("RecordedDt", ComponentModel.ListSortDirection.Descending)
+                                participant.cInterviewInfantList.SortList("RecordedDt", System.ComponentModel.ListSortDirection.Descending)
                                 For Each iinfant As cInterviewInfant In participant.cInterviewInfantList
                                     If iinfant.RecordedDt.Date >= DateAdd(DateInterval.Day, -BreastFeedingMaxDays, Date.Now.Date) AndAlso iinfant.RecordedDt.Date <= Date.Now.Date Then
                                         certReq.BFActionCodeWithInDays &= iinfant.BFActionCd
@@ -2014,7 +2014,7 @@ Public Class CertificationPresenter
                 End If
                 ' Sorting newest recorded first lets the helper below take the most recent usable
                 ' record.
-                filteredbloodlist.SortList("RecordedDt", ComponentModel.ListSortDirection.Descending)
+                filteredbloodlist.SortList("RecordedDt", System.ComponentModel.ListSortDirection.Descending)
                 Dim bloodwork As New cBloodWork
                 bloodwork = GettheLatestBloodWorkItemForCertification(filteredbloodlist)
                 If Not bloodwork Is Nothing Then
@@ -2721,7 +2721,7 @@ Public Class CertificationPresenter
 
                 Next
             End If
-            filteredbloodlist.SortList("RecordedDt", ComponentModel.ListSortDirection.Descending)
+            filteredbloodlist.SortList("RecordedDt", System.ComponentModel.ListSortDirection.Descending)
             Dim bloodwork As New cBloodWork
             bloodwork = GettheLatestBloodWorkItemForCertification(filteredbloodlist)
 
@@ -2766,7 +2766,7 @@ Public Class CertificationPresenter
                     ' The codes are sorted in descending order and each one is prepended, so the
                     ' list comes out ascending. Codes A and B give "A,B,", then "A, B, " after the
                     ' replace, and "A, B" after the trims.
-                    riskList.SortList("ParticipantRiskCd", ComponentModel.ListSortDirection.Descending)
+                    riskList.SortList("ParticipantRiskCd", System.ComponentModel.ListSortDirection.Descending)
                     'order by ParticipantRiskCd desc
                     For Each risk As cRiskDet In riskList
 
