@@ -1,0 +1,4 @@
+Namespace BFPCController.Interface.Services
+    Public Interface IBFPCService
+    End Interface
+End Namespace

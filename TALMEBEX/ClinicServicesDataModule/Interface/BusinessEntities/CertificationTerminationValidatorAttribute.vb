@@ -1,0 +1,16 @@
+Imports Microsoft.Practices.EnterpriseLibrary.Validation
+Imports Microsoft.Practices.EnterpriseLibrary.Validation.Validators
+
+Namespace ClinicServicesDataModule.Interface.BusinessEntities
+
+    <AttributeUsage(AttributeTargets.Class)>
+    Public NotInheritable Class CertificationTerminationValidatorAttribute
+        Inherits ValidatorAttribute
+
+        Protected Overrides Function DoCreateValidator(ByVal targetType As Type) As Validator
+            Return New CertificationTerminationValidator()
+        End Function
+
+    End Class
+
+End Namespace

@@ -1,0 +1,8 @@
+Namespace ClinicServicesDataModule.Interface.BusinessEntities
+
+    Public Class cInterviewPPBF
+        Inherits InterviewEvaluation
+
+    End Class
+
+End Namespace

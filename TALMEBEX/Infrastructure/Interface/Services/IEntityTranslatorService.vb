@@ -1,0 +1,4 @@
+Namespace Infrastructure.Interface.Services
+    Public Interface IEntityTranslatorService
+    End Interface
+End Namespace

@@ -1,0 +1,4 @@
+Namespace LAClinicCountiesController.Interface.Services
+    Public Interface ILocalAgencyService
+    End Interface
+End Namespace
