@@ -74,15 +74,11 @@ Namespace ClinicServicesDataModule
             lblBloodWorkInd = Indicator("BW", 6, "Blood Work")
             lblMiscarriageInd = Indicator("M", 7, "Miscarriage")
 
-            lblDOBData.DataBindings.Add(New Binding("Text", bsParticipant, "BirthDtDate", True, DataSourceUpdateMode.Never, String.Empty, "MM/dd/yyyy"))
-            lblEDDData.DataBindings.Add(New Binding("Text", bsParticipant, "ExpectedBirthDtDate", True, DataSourceUpdateMode.Never, String.Empty, "MM/dd/yyyy"))
-            lblWICStatusData.DataBindings.Add(New Binding("Text", bsParticipant, "CurrentWicStatusCd", True, DataSourceUpdateMode.Never))
-            Dim category As New Binding("Text", bsParticipant, "CurrentParticipantType", True, DataSourceUpdateMode.Never)
-            AddHandler category.Format, AddressOf FormatCategory
-            lblCategoryData.DataBindings.Add(category)
-            Dim certificationEnd As New Binding("Text", bsParticipant, "LatestCertification", True, DataSourceUpdateMode.Never)
-            AddHandler certificationEnd.Format, AddressOf FormatCertificationEnd
-            lblCertEndData.DataBindings.Add(certificationEnd)
+            BindHeader(lblCategoryData, "CurrentParticipantType", AddressOf FormatCategory)
+            BindHeader(lblDOBData, "BirthDtDate", AddressOf FormatDate)
+            BindHeader(lblWICStatusData, "CurrentWicStatusCd", Nothing)
+            BindHeader(lblCertEndData, "LatestCertification", AddressOf FormatCertificationEnd)
+            BindHeader(lblEDDData, "ExpectedBirthDtDate", AddressOf FormatDate)
 
             Controls.AddRange(New System.Windows.Forms.Control() {bngPrimary, pnlHeader, baseNavigatorUserControl, txtFocus, lblModifiedUser, lblmodifiedDate})
         End Sub
@@ -92,6 +88,12 @@ Namespace ClinicServicesDataModule
             pnlHeader.Controls.Add(label)
             Return label
         End Function
+
+        Private Sub BindHeader(ByVal label As Label, ByVal member As String, ByVal format As ConvertEventHandler)
+            Dim binding As New Binding("Text", bsParticipant, member, True, DataSourceUpdateMode.Never)
+            If format IsNot Nothing Then AddHandler binding.Format, format
+            label.DataBindings.Add(binding)
+        End Sub
 
         ''' <summary>A boxed marker in the header's third row, shown while it applies to the participant.</summary>
         Private Function Indicator(ByVal text As String, ByVal index As Integer, ByVal toolTip As String) As Label
@@ -133,7 +135,7 @@ Namespace ClinicServicesDataModule
         Protected Sub BindParticipantData()
             If _dataModule Is Nothing OrElse _dataModule.BenefitFamily Is Nothing Then Return
             Dim current As cParticipant = _dataModule.CurrentParticipant
-            Dim participants As List(Of cParticipant) = _dataModule.BenefitFamily.CurrentParticipants
+            Dim participants As List(Of cParticipant) = _dataModule.BenefitFamily.AllParticipants
             bsParticipant.DataSource = participants
             bngPrimary.DisplayMember = "FullNameFirstNameFirst"
             bngPrimary.ValueMember = "ID"
@@ -165,7 +167,7 @@ Namespace ClinicServicesDataModule
             If p.CurrentBirthAnthro IsNot Nothing Then birthWeeks = If(p.CurrentBirthAnthro.DiagnosedWeeksGestationNr, p.CurrentBirthAnthro.WeeksGestationNr)
             If p.BirthDtDate.HasValue Then
                 Dim birth As Date = p.BirthDtDate.Value
-                lblAgeData.Text = If(p.IsInfant, p.AgeForInfant(birth, today), If(p.IsChild, CStr(p.AgeForChild(birth, today)), p.AgeForAdult(birth, today)))
+                lblAgeData.Text = If(p.IsInfant, p.AgeForInfant(birth, today), If(p.IsChild, p.AgeForChild(birth, today) & " Months", p.AgeForAdult(birth, today)))
                 ' An infant born before 37 weeks also gets the age adjusted for prematurity.
                 If p.IsInfant AndAlso birthWeeks.HasValue AndAlso birthWeeks.Value < 37 Then lblGAAData.Text = p.GetGAAge(birth, today, birthWeeks.Value)
             End If
@@ -198,6 +200,10 @@ Namespace ClinicServicesDataModule
                 Case "N" : e.Value = "Postpartum"
                 Case Else : e.Value = code
             End Select
+        End Sub
+
+        Private Sub FormatDate(ByVal sender As Object, ByVal e As ConvertEventArgs)
+            e.Value = If(TypeOf e.Value Is Date, CDate(e.Value).ToString("MM/dd/yyyy"), String.Empty)
         End Sub
 
         Private Sub FormatCertificationEnd(ByVal sender As Object, ByVal e As ConvertEventArgs)

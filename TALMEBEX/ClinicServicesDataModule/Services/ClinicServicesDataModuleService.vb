@@ -81,7 +81,7 @@ Namespace ClinicServicesDataModule.Services
             If _family Is Nothing Then
                 CurrentParticipant = Nothing
             Else
-                Dim participants As ClientList(Of cParticipant) = _family.CurrentParticipants
+                Dim participants As ClientList(Of cParticipant) = _family.AllParticipants
                 CurrentParticipant = If(participants.FirstOrDefault(Function(p) p.ID = currentId), participants.FirstOrDefault())
             End If
             RaiseEvent FamilyRefreshed(Me, EventArgs.Empty)

@@ -7,6 +7,9 @@ Namespace Infrastructure.Control
     Public Class WicBinding
         Inherits Binding
 
+        Private _sourceValue As Object
+        Private _shownValue As Object
+
         Public Sub New(ByVal propertyName As String, ByVal dataSource As Object, ByVal dataMember As String, ByVal formattingEnabled As Boolean)
             MyBase.New(propertyName, dataSource, dataMember, formattingEnabled)
             Initialize(formattingEnabled)
@@ -29,17 +32,34 @@ Namespace Infrastructure.Control
         End Sub
 
         Protected Overrides Sub OnFormat(ByVal cevent As ConvertEventArgs)
+            _sourceValue = cevent.Value
             MyBase.OnFormat(cevent)
-            If cevent.DesiredType IsNot GetType(String) OrElse Not String.IsNullOrEmpty(FormatString) Then Return
-            Dim value As Date
-            If TypeOf cevent.Value Is DateTimeOffset Then
-                value = DirectCast(cevent.Value, DateTimeOffset).DateTime
-            ElseIf TypeOf cevent.Value Is Date Then
-                value = DirectCast(cevent.Value, Date)
-            Else
-                Return
-            End If
-            cevent.Value = If(value = Date.MinValue, String.Empty, value.ToString("MM/dd/yyyy"))
+            If cevent.DesiredType Is GetType(String) Then cevent.Value = AsText(cevent.Value)
+            _shownValue = cevent.Value
         End Sub
+
+        ''' <summary>
+        ''' Text the binding showed itself goes back as the value it came from, so writing a shown
+        ''' value back (as a control bound OnPropertyChanged does) keeps a date's time and offset.
+        ''' </summary>
+        Protected Overrides Sub OnParse(ByVal cevent As ConvertEventArgs)
+            If Equals(cevent.Value, _shownValue) Then cevent.Value = _sourceValue
+            MyBase.OnParse(cevent)
+        End Sub
+
+        Private Function AsText(ByVal value As Object) As Object
+            If Not String.IsNullOrEmpty(FormatString) Then
+                Return If(TypeOf value Is IFormattable, DirectCast(value, IFormattable).ToString(FormatString, FormatInfo), value)
+            End If
+            Dim shown As Date
+            If TypeOf value Is DateTimeOffset Then
+                shown = DirectCast(value, DateTimeOffset).DateTime
+            ElseIf TypeOf value Is Date Then
+                shown = DirectCast(value, Date)
+            Else
+                Return value
+            End If
+            Return If(shown = Date.MinValue, String.Empty, shown.ToString("MM/dd/yyyy"))
+        End Function
     End Class
 End Namespace
