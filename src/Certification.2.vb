@@ -466,8 +466,8 @@ Partial Public Class Certification
         'bsCertTerm
         '
         Me.bsCertTerm.AllowNew = True
-        Me.bsCertTerm.DataMember = "cCertificationTerminationList"
         Me.bsCertTerm.DataSource = Me.bsAllCertification
+        Me.bsCertTerm.DataMember = "cCertificationTerminationList"
         '
         'navTermination
         '

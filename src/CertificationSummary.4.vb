@@ -399,4 +399,100 @@ Partial Public Class CertificationSummary
 
     End Sub
 
+    ''' <summary>
+    ''' Prints one page of the summary. Before the first page the pages are laid out once on a scratch
+    ''' bitmap, so that totalPage holds the real count when IncrementPage prints "Page N of M".
+    ''' </summary>
+    Private Sub PrintDocument_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles _printDocument.PrintPage
+        If _currentIndex = 0 AndAlso _hshPrinted.Count = 0 Then
+            Using scratchImage As New Bitmap(1, 1), scratch As Graphics = Graphics.FromImage(scratchImage)
+                Dim scratchArgs As New PrintPageEventArgs(scratch, e.MarginBounds, e.PageBounds, e.PageSettings)
+                totalPage = Integer.MaxValue
+                Do
+                    PrintSummaryPage(sender, scratchArgs)
+                Loop While scratchArgs.HasMorePages
+            End Using
+            _currentIndex = 0
+            nPageNo = 1
+            _hshPrinted.Clear()
+        End If
+        PrintSummaryPage(sender, e)
+    End Sub
+
+    ''' <summary>
+    ''' Draws the header image and then the pop-up's sections, each a group box followed by its
+    ''' caption/value label pairs in the order they show. Rows already printed are skipped by the
+    ''' helpers; the page ends as soon as one of them has moved on to the next page. A value longer
+    ''' than cutoff characters is wrapped, and a wrapped last row leaves its section open for the next
+    ''' header's line to close.
+    ''' </summary>
+    Private Sub PrintSummaryPage(ByVal sender As Object, ByVal e As PrintPageEventArgs)
+        Const cutoff As Integer = 45
+        Dim page As Integer = _currentIndex
+        Dim yPosition As Single = 2
+        Dim sectionClosed As Boolean
+        Dim headerImage As Image = _presenter.HeaderImage
+        Dim sections As New List(Of Windows.Forms.Control())
+        sections.Add({grpParticipant, lblParticipantName, lblParticipantNameData, lblPersonID, lblPersonIDData, lblBirthDate, lblBirthDateData,
+            lblCurrentAge, lblCurrentAgeData, lblCurrentGAA, lblCurrentGAAData, lblRaces, lblRacesData, lblHispanic, lblHispanicData,
+            lblSex, lblSexData, lblParticipantCategory, lblParticipantCategoryData, lblFBIssuance, lblFBIssuanceData, lblEndorserName, lblEndorserNameData})
+        sections.Add({grpApplication, lblApplicationType, lblApplicationTypeData, lblApplicationDate, lblApplicationDateData,
+            lblVOCLastCertBeginDate, lblVOCLastCertBeginDateData, lblVOCLastCertEndDate, lblVOCLastCertEndDateData})
+        sections.Add({grpCertification, lblCertificationStartDate, lblCertificationStartDateData, lblCertificationEndDate, lblCertificationEndDateData,
+            lblCertCategory, CertCategoryData, lblCatEligEndDate, lblCatEligEndDateData, lblCertStaffMember, lblCertStaffMemberData,
+            lblProvisionalCert, lblProvisionalCertData, lblMissingProof, lblMissingProofData})
+        sections.Add({grpIdentity, lblIdentityRecordDate, lblIdentityRecordDateData, lblIdentityProof, lblIdentityProofData,
+            lblPhysicallyPresent, lblPhysicallyPresentData, lblIdentityStaffMember, lblIdentityStaffMemberData})
+        sections.Add({grpAddress, Label7, lblResidencyDateData, lblResidencyProof, lblResidencyProofData, lblAddressEffectiveDate, lblAddressEffectiveDateData,
+            lblAddressLine1, lblAddressLine1Data, lblCity, lblCityData, Label3, Label2, Label1, lblStateData, Label4, Label5})
+        sections.Add({grpIncome, lblEconomicUnit, lblEconomicUnitData, lblIncomeRecordDate, lblIncomeRecordDateData, lblYearlyTotalIncome, lblYearlyTotalIncomeData,
+            lblHouseholdSizeNumber, lblHouseholdSizeNumberData, lblIncomeProof, lblIncomeProofData, lblIncomeStaffMember, lblIncomeStaffMemberData})
+        sections.Add({grpAdjunctEligibility, lblMedicalAssistance, lblMedicalAssistanceData, lblMedicalAssistanceID, lblMedicalAssistanceIDData,
+            lblFoodStamps, lblFoodStampsData, lblTANF, lblTANFData, lblAdjunctEligProof, lblAdjunctEligProofData, lblAdjunctEligStaffMember, lblAdjunctEligStaffMemberData})
+        sections.Add({grpBloodwork, lblBloodWorkRecordDate, lblBloodWorkRecordDateData, lblBloodWorkDate, lblBloodWorkDateData, lblHemoglobin, lblHemoglobinData,
+            lblHematocrit, lblHematocritData, lblNoTest, lblNoTestData, lblBloodWorkStaffMember, lblBloodWorkStaffMemberData})
+        sections.Add({grpAnthropometric, lblAnthropometricRecordDate, lblAnthropometricRecordDateData, lblMeasurementDate, lblMeasurementDateData,
+            lblHeight, lblHeightData, lblWeight, lblWeightData, lblAnthropometricStaffMember, lblAnthropometricStaffmemberData})
+        sections.Add({grpBreastfeeding, lblWICReportDate, lblWICReportDateData, lblEverBreastfed, lblEverBreastfedData,
+            lblCurrentlyBreastfed, lblCurrentlyBreastfedData, lblBFDescription, lblBFDescriptionData})
+        sections.Add({grpBirthMeasurements, lblBirthLength, lblBirthLengthData, lblBirthWeight, lblBirthWeightData})
+        sections.Add({grpRisks, lblRiskRecordDate, lblRiskRecordDateData, lblRisks, lblRiskData, lblHighRisk, lblHighRiskData, lblRiskPriority, lblRiskPriorityData})
+        sections.Add({grpPregnancy, lblPregnancyEffectiveDate, lblPregnancyEffectiveDateData, lblPregnancyEDD, lblPregnancyEDDData, lblPregnancyLMP, lblPregnancyLMPData,
+            lblPrePregnancyWeight, lblPrePregnancyWeightData, lblPregnancyADD, lblPregnancyADDData, lblPregnancyWeightGained, lblPregnancyWeightGainedData})
+        ' The voter group shows under the same rule as in BindData.
+        If _presenter.UseVoterReg.Trim() = "Yes" Then
+            sections.Add({grpVoter, lblVoterRecordDate, lblVoterRecordDateData, lblVoterRegisteredAlready, lblVoterRegisteredAlreadyData,
+                lblVoterRegisteredToday, lblVoterRegisteredTodayData})
+        End If
+        sections.Add({grpFoodPackage, lblFoodPackage, lblFoodPackageData})
+
+        e.Graphics.PageUnit = GraphicsUnit.Inch
+        If headerImage IsNot Nothing Then
+            e.Graphics.DrawImage(headerImage, e.MarginBounds.Left / 100.0F, e.MarginBounds.Top / 100.0F, 0.75F, 0.75F)
+        End If
+        For Each section In sections
+            If _currentIndex <> page Then Return
+            DrawSectionHeader(sender, e, yPosition, section(0).Text)
+            For i As Integer = 1 To section.Length - 2 Step 2
+                If _currentIndex <> page Then Return
+                Dim value As String = section(i + 1).Text
+                sectionClosed = (i = section.Length - 2) AndAlso value.Length <= cutoff
+                If value.Length > cutoff Then
+                    DrawMultiLineEntry(sender, e, yPosition, section(i).Text, value.Split(" "c), section(i + 1).Name, cutoff)
+                Else
+                    DrawSingleLineEntry(sender, e, yPosition, section(i).Text, value, sectionClosed, section(i + 1).Name)
+                End If
+            Next
+        Next
+
+        ' Everything is drawn, so this is the last page; it ends here unless the last row already
+        ' ended it.
+        If _currentIndex = page Then
+            totalPage = page + 1
+            IncrementPage(sender, e, yPosition, sectionClosed)
+        End If
+        totalPage = _currentIndex
+        e.HasMorePages = False
+    End Sub
+
 End Class

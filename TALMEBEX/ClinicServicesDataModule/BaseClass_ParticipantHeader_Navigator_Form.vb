@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports Microsoft.Practices.CompositeUI
 Imports Microsoft.Practices.CompositeUI.EventBroker
 Imports TALMEBEX.ClinicServicesDataModule.Interface.BusinessEntities
@@ -136,6 +137,7 @@ Namespace ClinicServicesDataModule
             If _dataModule Is Nothing OrElse _dataModule.BenefitFamily Is Nothing Then Return
             Dim current As cParticipant = _dataModule.CurrentParticipant
             Dim participants As List(Of cParticipant) = _dataModule.BenefitFamily.AllParticipants
+            ResetListPositions(bsParticipant, True)
             bsParticipant.DataSource = participants
             bngPrimary.DisplayMember = "FullNameFirstNameFirst"
             bngPrimary.ValueMember = "ID"
@@ -241,8 +243,46 @@ Namespace ClinicServicesDataModule
         End Sub
 #End Region
 
+#Region "List positions"
+        Private Shared ReadOnly ListPositionField As FieldInfo = GetType(CurrencyManager).GetField("listposition", BindingFlags.Instance Or BindingFlags.NonPublic)
+
+        ''' <summary>
+        ''' Mono gives a BindingSource a new list without moving its CurrencyManager's position, and its children and
+        ''' ListChanged handlers read Current at that stale position before anything moves it. So before a source's
+        ''' list (and with it its children's lists) is replaced, the position of each list about to be replaced is
+        ''' set to 0, which is valid for any list that is not empty (Current is not read on an empty one). The
+        ''' children's lists are replaced on CurrentItemChanged, which follows the parent's CurrentChanged.
+        ''' </summary>
+        Private Sub ResetListPositions(ByVal parent As BindingSource, ByVal includeParent As Boolean)
+            For Each source As BindingSource In BindingSources()
+                Dim ancestor As BindingSource = If(includeParent, source, TryCast(source.DataSource, BindingSource))
+                While ancestor IsNot Nothing AndAlso ancestor IsNot parent
+                    ancestor = TryCast(ancestor.DataSource, BindingSource)
+                End While
+                If ancestor IsNot Nothing Then ListPositionField.SetValue(source.CurrencyManager, 0)
+            Next
+        End Sub
+
+        ''' <summary>The BindingSources of this form and of the screen built on it.</summary>
+        Private Function BindingSources() As List(Of BindingSource)
+            Dim sources As New List(Of BindingSource)
+            Dim type As Type = Me.GetType()
+            While type IsNot GetType(Form)
+                For Each field As FieldInfo In type.GetFields(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)
+                    Dim source As BindingSource = TryCast(field.GetValue(Me), BindingSource)
+                    If source IsNot Nothing AndAlso Not sources.Contains(source) Then sources.Add(source)
+                Next
+                type = type.BaseType
+            End While
+            Return sources
+        End Function
+#End Region
+
 #Region "Events"
         Protected Overrides Sub OnLoad(ByVal e As EventArgs)
+            For Each source As BindingSource In BindingSources()
+                AddHandler source.CurrencyManager.CurrentChanged, Sub(sender, args) ResetListPositions(source, False)
+            Next
             BindParticipantData()
             MyBase.OnLoad(e)
         End Sub

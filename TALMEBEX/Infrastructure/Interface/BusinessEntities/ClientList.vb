@@ -8,6 +8,7 @@ Namespace Infrastructure.Interface.BusinessEntities
     ''' Entity list with look-ups by a Hashtable of property name -> value. String values match trimmed and
     ''' case-insensitively, as codes do; other values match with Equals.
     ''' </summary>
+    <TypeDescriptionProvider(GetType(ClientListDescriptionProvider))> _
     Public Class ClientList(Of T)
         Inherits List(Of T)
 
