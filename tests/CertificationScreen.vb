@@ -1,6 +1,9 @@
 Imports System.IO
 Imports System.Reflection
 Imports Microsoft.Practices.CompositeUI
+Imports Newtonsoft.Json
+Imports Newtonsoft.Json.Linq
+Imports TALMEBEX.ClinicServicesDataModule.Interface.BusinessEntities
 Imports TALMEBEX.Shell
 
 ''' <summary>
@@ -21,8 +24,13 @@ Public NotInheritable Class CertificationScreen
     Private ReadOnly _timer As New Timer With {.Interval = 50}
     Private _answering As Boolean
 
-    Public Sub New(Optional ByVal dataFile As String = "ClinicData.json")
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TestData", dataFile), Me.DataFile)
+    ''' <summary>The program over a copy of the tests' data file or, with reopen, over that data file itself.</summary>
+    Public Sub New(Optional ByVal dataFile As String = "ClinicData.json", Optional ByVal reopen As Boolean = False)
+        If reopen Then
+            Me.DataFile = dataFile
+        Else
+            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TestData", dataFile), Me.DataFile)
+        End If
         RootWorkItem = ShellApplication.CreateRootWorkItem(Me.DataFile)
         Shell = New ShellForm(RootWorkItem)
         ShellApplication.LoadFamily(RootWorkItem, Guid.Empty)
@@ -32,6 +40,25 @@ Public NotInheritable Class CertificationScreen
         Shell.Show()
         Application.DoEvents()
     End Sub
+
+    ''' <summary>The program over a copy of the tests' data file that edit changed first (dates stay as written).</summary>
+    Public Shared Function WithData(ByVal edit As Action(Of JObject)) As CertificationScreen
+        Dim data As JObject
+        Using reader As New JsonTextReader(New StringReader(File.ReadAllText(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "TestData", "ClinicData.json")))) With {.DateParseHandling = DateParseHandling.None}
+            data = JObject.Load(reader)
+        End Using
+        edit(data)
+        Dim copy As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".json")
+        File.WriteAllText(copy, data.ToString())
+        Return New CertificationScreen(copy, True)
+    End Function
+
+    ''' <summary>Closes the program and starts it again over the same data file, which the new one then owns.</summary>
+    Public Function Restart() As CertificationScreen
+        _timer.Dispose()
+        Shell.Dispose()
+        Return New CertificationScreen(DataFile, True)
+    End Function
 
     ''' <summary>Answers the next dialog: the action gets the dialog's window.</summary>
     Public Sub WhenDialog(ByVal answer As Action(Of Form))
@@ -61,6 +88,14 @@ Public NotInheritable Class CertificationScreen
     ''' <summary>A BindingSource (or other field) of the screen.</summary>
     Public Function Source(ByVal name As String) As BindingSource
         Return DirectCast(GetField(View, name), BindingSource)
+    End Function
+
+    ''' <summary>Moves the participant navigator to the family member with that first name.</summary>
+    Public Function ShowParticipant(ByVal firstName As String) As cParticipant
+        Dim participants As BindingSource = Source("bsParticipant")
+        participants.Position = participants.Cast(Of cParticipant)().ToList().FindIndex(Function(p) p.FamilyMember.FirstName = firstName)
+        Application.DoEvents()
+        Return DirectCast(participants.Current, cParticipant)
     End Function
 
     ''' <summary>The shell's Save button, as the user presses it.</summary>

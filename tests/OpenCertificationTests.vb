@@ -9,7 +9,7 @@ Public Class OpenCertificationTests
     Public Sub OpeningTheScreenShowsTheFamilyTheirCertificationsAndTheReasonLists()
         Using screen As New CertificationScreen()
             Dim participants = screen.Source("bsParticipant")
-            Assert.Equal(3, participants.Count)
+            Assert.Equal(4, participants.Count)
             Dim certifications = screen.Source("bsAllCertification")
             Dim first = DirectCast(participants.Current, cParticipant)
             Assert.Equal(first.SortedCertificationList.Select(Function(c) c.ID), certifications.Cast(Of cCertification)().Select(Function(c) c.ID))

@@ -263,6 +263,45 @@ Namespace ClinicServicesDataModule
             Next
         End Sub
 
+        Private Shared ReadOnly PositionChangedKey As Object = GetType(BindingSource).GetField("PositionChangedEvent", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+        Private Shared ReadOnly EventsProperty As PropertyInfo = GetType(System.ComponentModel.Component).GetProperty("Events", BindingFlags.Instance Or BindingFlags.NonPublic)
+
+        ''' <summary>
+        ''' Mono's CurrencyManager raises PositionChanged on every reset (as ResetBindings makes) even when neither the
+        ''' position nor the current record moved; .NET raises it only when the position changes. So the screen's
+        ''' PositionChanged handlers (which make its fields read-only again) are called only when the position or the
+        ''' current record changed.
+        ''' </summary>
+        Private Shared Sub RaisePositionChangedOnMovesOnly(ByVal source As BindingSource)
+            Dim events As System.ComponentModel.EventHandlerList = DirectCast(EventsProperty.GetValue(source, Nothing), System.ComponentModel.EventHandlerList)
+            Dim handlers As EventHandler = TryCast(events(PositionChangedKey), EventHandler)
+            If handlers Is Nothing Then Return
+            events.RemoveHandler(PositionChangedKey, handlers)
+            Dim position As Integer = source.Position
+            Dim current As Object = source.Current
+            events.AddHandler(PositionChangedKey, New EventHandler(
+                Sub(sender, e)
+                    If source.Position = position AndAlso source.Current Is current Then Return
+                    position = source.Position
+                    current = source.Current
+                    handlers(sender, e)
+                End Sub))
+        End Sub
+
+        ''' <summary>
+        ''' Mono's BindingSource.AddNew adds the new record without moving to it; .NET's makes it the current record, and
+        ''' the screens go on with it as Current. So a record that AddNew adds becomes the current one.
+        ''' </summary>
+        Private Shared Sub MoveToAddedRecords(ByVal source As BindingSource)
+            Dim adding As Boolean
+            AddHandler source.AddingNew, Sub(sender, e) adding = True
+            AddHandler source.ListChanged, Sub(sender, e)
+                                               If Not adding OrElse e.ListChangedType <> System.ComponentModel.ListChangedType.ItemAdded Then Return
+                                               adding = False
+                                               source.Position = e.NewIndex
+                                           End Sub
+        End Sub
+
         ''' <summary>The BindingSources of this form and of the screen built on it.</summary>
         Private Function BindingSources() As List(Of BindingSource)
             Dim sources As New List(Of BindingSource)
@@ -282,6 +321,8 @@ Namespace ClinicServicesDataModule
         Protected Overrides Sub OnLoad(ByVal e As EventArgs)
             For Each source As BindingSource In BindingSources()
                 AddHandler source.CurrencyManager.CurrentChanged, Sub(sender, args) ResetListPositions(source, False)
+                RaisePositionChangedOnMovesOnly(source)
+                MoveToAddedRecords(source)
             Next
             BindParticipantData()
             MyBase.OnLoad(e)

@@ -14,10 +14,20 @@ Namespace ClinicServer
         End Sub
 
         ''' <summary>
-        ''' A fresh copy of the stored family, or Nothing for an unknown ID.
+        ''' A fresh copy of the stored family, or Nothing for an unknown ID. Each certification comes with the
+        ''' snapshot taken for it (its family member's latest stored one with the same start date), as the
+        ''' server's family does.
         ''' </summary>
         Public Function GetBenefitFamily(ByVal familyId As Guid) As cBenefitFamily Implements IClinicProxyService.GetBenefitFamily
-            Return _database.GetFamily(familyId)
+            Dim family As cBenefitFamily = _database.GetFamily(familyId)
+            If family Is Nothing Then Return Nothing
+            For Each member As cFamilyMember In family.cFamilyMemberList.Where(Function(m) m.Participant IsNot Nothing)
+                Dim snapshots As List(Of cCertificationSnapshot) = _database.GetSnapshots(member.ID)
+                For Each certification As cCertification In member.Participant.cApplicationList.SelectMany(Function(a) a.cCertificationList)
+                    certification.CertificationSnapshot = snapshots.LastOrDefault(Function(s) s.CertificationStartDt.HasValue AndAlso s.CertificationStartDt.Value.Date = certification.StartDt.Date)
+                Next
+            Next
+            Return family
         End Function
 
         Public Function GetBenefitFamilyIds() As List(Of Guid) Implements IClinicProxyService.GetBenefitFamilyIds

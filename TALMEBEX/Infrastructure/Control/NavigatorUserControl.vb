@@ -243,7 +243,8 @@ Namespace Infrastructure.Control
             For index As Integer = 0 To Count - 1
                 _position.Items.Add(DisplayText(_bindingSource(index)))
             Next
-            _position.SelectedIndex = If(_bindingSource Is Nothing, -1, _bindingSource.Position)
+            ' A list emptied under Mono can keep its old position.
+            _position.SelectedIndex = If(_bindingSource Is Nothing, -1, Math.Min(_bindingSource.Position, Count - 1))
             _filling = False
             UpdateItems()
         End Sub

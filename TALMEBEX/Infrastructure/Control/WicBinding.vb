@@ -7,8 +7,12 @@ Namespace Infrastructure.Control
     Public Class WicBinding
         Inherits Binding
 
+        Private Shared ReadOnly OnCurrentItemChangedMethod As Reflection.MethodInfo = GetType(BindingSource).GetMethod("OnCurrentItemChanged", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
         Private _sourceValue As Object
         Private _shownValue As Object
+        Private _enteredValue As Object
+        Private _parsedValue As Object
+        Private _modified As Boolean
 
         Public Sub New(ByVal propertyName As String, ByVal dataSource As Object, ByVal dataMember As String, ByVal formattingEnabled As Boolean)
             MyBase.New(propertyName, dataSource, dataMember, formattingEnabled)
@@ -43,8 +47,28 @@ Namespace Infrastructure.Control
         ''' value back (as a control bound OnPropertyChanged does) keeps a date's time and offset.
         ''' </summary>
         Protected Overrides Sub OnParse(ByVal cevent As ConvertEventArgs)
-            If Equals(cevent.Value, _shownValue) Then cevent.Value = _sourceValue
+            _enteredValue = cevent.Value
+            _modified = Not Equals(cevent.Value, _shownValue)
+            If Not _modified Then cevent.Value = _sourceValue
             MyBase.OnParse(cevent)
+            _parsedValue = cevent.Value
+        End Sub
+
+        ''' <summary>
+        ''' A value the user changed, once written, is announced as a change of the BindingSource's current record
+        ''' (CurrentItemChanged, then ListChanged ItemChanged), as .NET's BindingSource does when a bound property is
+        ''' set; Mono's raises nothing, so the screens would not validate what was entered.
+        ''' </summary>
+        Protected Overrides Sub OnBindingComplete(ByVal e As BindingCompleteEventArgs)
+            MyBase.OnBindingComplete(e)
+            If e.BindingCompleteContext <> BindingCompleteContext.DataSourceUpdate OrElse e.BindingCompleteState <> BindingCompleteState.Success OrElse Not _modified Then Return
+            _modified = False
+            _shownValue = _enteredValue
+            _sourceValue = _parsedValue
+            Dim source As BindingSource = TryCast(DataSource, BindingSource)
+            If source Is Nothing OrElse source.Position < 0 OrElse source.Count = 0 Then Return
+            OnCurrentItemChangedMethod.Invoke(source, New Object() {EventArgs.Empty})
+            source.ResetCurrentItem()
         End Sub
 
         Private Function AsText(ByVal value As Object) As Object

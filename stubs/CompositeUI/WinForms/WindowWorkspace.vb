@@ -54,6 +54,8 @@ Namespace Microsoft.Practices.CompositeUI.WinForms
             AddHandler window.FormClosing, Sub(sender, e)
                                                If Not _closing.Contains(window) AndAlso e.CloseReason = CloseReason.UserClosing Then OnWindowFormClosing(window, e)
                                            End Sub
+            ' Mono's modal loop disables every other form, the hosted view (a form too) among them.
+            AddHandler window.Shown, Sub(sender, e) view.Enabled = True
             AddHandler window.FormClosed, Sub(sender, e) Forget(smartPart, view)
             AddHandler view.Disposed, Sub(sender, e) Close(smartPart)
             If info.Modal Then

@@ -303,10 +303,13 @@ Namespace ClinicServicesDataModule.Interface.BusinessEntities
             End Get
         End Property
 
+        ''' <summary>
+        ''' In US dollars whatever the machine's culture (without one, "C" gives the generic currency sign).
+        ''' </summary>
         <JsonIgnore>
         Public ReadOnly Property TotalYearlyIncomeAmtString As String
             Get
-                Return If(TotalYearlyIncomeAmt.HasValue, TotalYearlyIncomeAmt.Value.ToString("C"), String.Empty)
+                Return If(TotalYearlyIncomeAmt.HasValue, TotalYearlyIncomeAmt.Value.ToString("C", Globalization.CultureInfo.GetCultureInfo("en-US")), String.Empty)
             End Get
         End Property
 
