@@ -302,18 +302,21 @@ Namespace ClinicServicesDataModule
                                            End Sub
         End Sub
 
-        ''' <summary>The BindingSources of this form and of the screen built on it.</summary>
+        Private _bindingSources As List(Of BindingSource)
+
+        ''' <summary>The BindingSources of this form and of the screen built on it, found once.</summary>
         Private Function BindingSources() As List(Of BindingSource)
-            Dim sources As New List(Of BindingSource)
+            If _bindingSources IsNot Nothing Then Return _bindingSources
+            _bindingSources = New List(Of BindingSource)
             Dim type As Type = Me.GetType()
             While type IsNot GetType(Form)
                 For Each field As FieldInfo In type.GetFields(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.DeclaredOnly)
                     Dim source As BindingSource = TryCast(field.GetValue(Me), BindingSource)
-                    If source IsNot Nothing AndAlso Not sources.Contains(source) Then sources.Add(source)
+                    If source IsNot Nothing AndAlso Not _bindingSources.Contains(source) Then _bindingSources.Add(source)
                 Next
                 type = type.BaseType
             End While
-            Return sources
+            Return _bindingSources
         End Function
 #End Region
 

@@ -77,13 +77,7 @@ Namespace ClinicServer
         ''' </summary>
         Public Sub PutFamily(ByVal family As cBenefitFamily)
             SyncLock _lock
-                Dim index As Integer = Families.FindIndex(Function(f) f.ID = family.ID)
-                If index < 0 Then
-                    Families.Add(Copy(family))
-                Else
-                    Families(index) = Copy(family)
-                End If
-                Save()
+                Put(Families, family, Function(f) f.ID)
             End SyncLock
         End Sub
 
@@ -101,14 +95,21 @@ Namespace ClinicServer
         ''' </summary>
         Public Sub PutSnapshot(ByVal snapshot As cCertificationSnapshot)
             SyncLock _lock
-                Dim index As Integer = CertificationSnapshots.FindIndex(Function(s) s.ID = snapshot.ID)
-                If index < 0 Then
-                    CertificationSnapshots.Add(Copy(snapshot))
-                Else
-                    CertificationSnapshots(index) = Copy(snapshot)
-                End If
-                Save()
+                Put(CertificationSnapshots, snapshot, Function(s) s.ID)
             End SyncLock
+        End Sub
+
+        ''' <summary>
+        ''' Stores a copy of the record in place of the one with its ID (or as a new one) and writes the file.
+        ''' </summary>
+        Private Sub Put(Of T)(ByVal records As List(Of T), ByVal record As T, ByVal idOf As Func(Of T, Guid))
+            Dim index As Integer = records.FindIndex(Function(r) idOf(r) = idOf(record))
+            If index < 0 Then
+                records.Add(Copy(record))
+            Else
+                records(index) = Copy(record)
+            End If
+            Save()
         End Sub
     End Class
 End Namespace
