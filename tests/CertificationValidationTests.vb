@@ -34,7 +34,7 @@ Public Class CertificationValidationTests
                         {"FirstUseDt", "2026-12-01T00:00:00-06:00"}, {"LastUseDt", fiLastUse & "T00:00:00-06:00"}, {"ID", Guid.NewGuid()}})
                 End If
             End Sub)
-            Dim sofia As cParticipant = Family.Show(screen, "Sofia")
+            Dim sofia As cParticipant = screen.ShowParticipant("Sofia")
             Dim certification As cCertification = sofia.CurrentCertification
             certification.ModifyCertificationEndDt = Date.Parse(modified)
 

@@ -12,7 +12,7 @@ Public Class FulfillTests
     <Fact>
     Public Sub FulfillingAProvisionalCertificationWithItsProofsMakesTheApplicationRegular()
         Using screen As New CertificationScreen()
-            Dim elena As cParticipant = Family.Show(screen, "Elena")
+            Dim elena As cParticipant = screen.ShowParticipant("Elena")
             Dim result As String = Nothing
             screen.WhenDialog(Sub(window)
                                   result = screen.Find(Of Label)("lblResultData", window).Text
@@ -48,7 +48,7 @@ Public Class FulfillTests
                 snapshot(field) = value
                 If adjunctProof IsNot Nothing Then snapshot("ProofOfAdjunctEligCd") = adjunctProof
             End Sub)
-            Dim elena As cParticipant = Family.Show(screen, "Elena")
+            Dim elena As cParticipant = screen.ShowParticipant("Elena")
             Dim shown As String() = Nothing
             screen.WhenDialog(Sub(window)
                                   shown = {screen.Find(Of Label)("lblResultData", window).Text, screen.Find(Of Control)("txtMessageData", window).Text.Trim()}
@@ -85,27 +85,23 @@ Public Class FulfillTests
                         application("cParticipantStatusList").Value(Of JArray).Add(New JObject From {{"App_ID", application("ID")}, {"RecordedDt", "2026-12-01T00:00:00-06:00"},
                                                                                                    {"WICStatusCd", "T   "}, {"ID", Guid.NewGuid()}})
                     Case "terminated", "terminated later", "reinstated"
-                        Dim termination As New JObject From {{"Cert_ID", certification("ID")}, {"CertTermReasonCd", "MOVE"}, {"ID", Guid.NewGuid()},
-                                                            {"EffectiveDt", If(change = "terminated later", Date.Today.AddDays(10), Date.Today.AddDays(-5)).ToString("yyyy-MM-dd") & "T04:00:00+00:00"}}
-                        If change = "reinstated" Then termination("ReinstateDt") = Date.Today.AddDays(-1).ToString("yyyy-MM-dd") & "T00:00:00+00:00"
-                        certification("cCertificationTerminationList").Value(Of JArray).Add(termination)
+                        Family.AddTerminationRecord(certification, If(change = "terminated later", Date.Today.AddDays(10), Date.Today.AddDays(-5)).ToString("yyyy-MM-dd") & "T04:00:00+00:00", change = "reinstated")
                 End Select
             End Sub)
-            Family.Show(screen, name)
+            screen.ShowParticipant(name)
             Assert.Equal(offered, screen.Find(Of Button)("btnFulfillProv").Enabled)
         End Using
     End Sub
 End Class
 
-''' <summary>The family of the tests' data file: picking a participant on the screen, and their records in the data.</summary>
+''' <summary>The family of the tests' data file: their records in the data.</summary>
 Friend Module Family
-    ''' <summary>Moves the screen to the participant with that first name, as the participant navigator does.</summary>
-    Public Function Show(ByVal screen As CertificationScreen, ByVal firstName As String) As cParticipant
-        Dim participants As BindingSource = screen.Source("bsParticipant")
-        participants.Position = participants.Cast(Of cParticipant)().ToList().FindIndex(Function(p) p.FamilyMember.FirstName = firstName)
-        Application.DoEvents()
-        Return DirectCast(participants.Current, cParticipant)
-    End Function
+    ''' <summary>Adds a MOVE termination effective at that time to the certification, reinstated yesterday when asked.</summary>
+    Public Sub AddTerminationRecord(ByVal certification As JToken, ByVal effectiveDt As String, ByVal reinstated As Boolean)
+        Dim termination As New JObject From {{"Cert_ID", certification("ID")}, {"CertTermReasonCd", "MOVE"}, {"ID", Guid.NewGuid()}, {"EffectiveDt", effectiveDt}}
+        If reinstated Then termination("ReinstateDt") = Date.Today.AddDays(-1).ToString("yyyy-MM-dd") & "T00:00:00+00:00"
+        certification("cCertificationTerminationList").Value(Of JArray).Add(termination)
+    End Sub
 
     Public Function Member(ByVal data As JObject, ByVal firstName As String) As JObject
         Return data("Families")(0)("cFamilyMemberList").Cast(Of JObject)().Single(Function(m) m("FirstName").ToString() = firstName)

@@ -11,7 +11,7 @@ Public Class ModifyEndDateTests
     <Fact>
     Public Sub AModifiedEndDateIsConfirmedValidatedAndSaved()
         Using screen As New CertificationScreen()
-            Dim sofia As cParticipant = Family.Show(screen, "Sofia")
+            Dim sofia As cParticipant = screen.ShowParticipant("Sofia")
             Dim certification As cCertification = sofia.CurrentCertification
             screen.WhenDialog(DialogResult.Yes)
             EnterEndDate(screen, New Date(2027, 6, 30))
@@ -34,7 +34,7 @@ Public Class ModifyEndDateTests
     <InlineData(DialogResult.Yes, "2027-01-31", "Benefits have already been issued past the modified certification end date.")>
     Public Sub AnEndDateDeclinedOrRefusedStaysAsItWas(ByVal answer As DialogResult, ByVal entered As String, ByVal message As String)
         Using screen As New CertificationScreen()
-            Dim certification As cCertification = Family.Show(screen, "Sofia").CurrentCertification
+            Dim certification As cCertification = screen.ShowParticipant("Sofia").CurrentCertification
             screen.WhenDialog(answer)
             EnterEndDate(screen, Date.Parse(entered))
 
@@ -67,13 +67,10 @@ Public Class ModifyEndDateTests
                     Case "ended"
                         certification("CertificationEndDt") = Date.Today.AddDays(-1).ToString("yyyy-MM-dd") & "T00:00:00+00:00"
                     Case "terminated", "reinstated"
-                        Dim termination As New JObject From {{"Cert_ID", certification("ID")}, {"CertTermReasonCd", "MOVE"}, {"ID", Guid.NewGuid()},
-                                                            {"EffectiveDt", Date.Today.AddDays(-5).ToString("yyyy-MM-dd") & "T00:00:00+00:00"}}
-                        If change = "reinstated" Then termination("ReinstateDt") = Date.Today.AddDays(-1).ToString("yyyy-MM-dd") & "T00:00:00+00:00"
-                        certification("cCertificationTerminationList").Value(Of JArray).Add(termination)
+                        Family.AddTerminationRecord(certification, Date.Today.AddDays(-5).ToString("yyyy-MM-dd") & "T00:00:00+00:00", change = "reinstated")
                 End Select
             End Sub)
-            Family.Show(screen, name)
+            screen.ShowParticipant(name)
             Assert.Equal(offered, screen.Find(Of Button)("btnModifyEndDate").Enabled)
         End Using
     End Sub

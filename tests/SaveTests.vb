@@ -10,7 +10,7 @@ Public Class SaveTests
     Public Sub SavedChangesAreInTheDataFileAndShownAfterARestart()
         Dim restarted As CertificationScreen = Nothing
         Using screen As New CertificationScreen()
-            Family.Show(screen, "Elena")
+            screen.ShowParticipant("Elena")
             screen.WhenDialog(Sub(window) screen.Click("btnClose", window))
             screen.Click("btnFulfillProv")
             screen.Save()
@@ -21,7 +21,7 @@ Public Class SaveTests
             restarted = screen.Restart()
         End Using
         Using restarted
-            Dim elena As cParticipant = Family.Show(restarted, "Elena")
+            Dim elena As cParticipant = restarted.ShowParticipant("Elena")
             Assert.Equal("Regular", DirectCast(CertificationScreen.GetField(restarted.View, "lblApplicationTypeData"), Label).Text)
             Assert.Equal("CERT", elena.CurrentParticipantStatus.ChangeReasonCd.Trim())
             Assert.False(restarted.Find(Of Button)("btnFulfillProv").Enabled)
@@ -36,7 +36,7 @@ Public Class SaveTests
     Public Sub SavingUnchangedKeepsTheScreenAndTheFamilyAsTheyWere()
         Using screen As New CertificationScreen()
             Dim before As JObject = Read(screen.DataFile)
-            Family.Show(screen, "Mateo")
+            screen.ShowParticipant("Mateo")
             Dim shown As Guid = DirectCast(screen.Source("bsAllCertification").Current, cCertification).ID
             screen.Save()
 
