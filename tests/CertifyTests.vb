@@ -149,6 +149,20 @@ Public Class CertifyTests
         End Using
     End Sub
 
+    ''' <summary>The result pop-up's message box keeps its designed height and shows Maria's error and warning in it.</summary>
+    <Fact>
+    Public Sub TheResultPopUpsMessageBoxKeepsItsHeightForTheErrorsAndWarnings()
+        Using screen As New CertificationScreen()
+            Certify(screen, Sub(popup)
+                                Dim messages As Control = Label(popup, "txtMessageData")
+                                Assert.Equal(149, messages.Height)
+                                Assert.Contains(Message(screen, 15119).Split("{"c)(0), messages.Text)
+                                Assert.Contains(Message(screen, 15111).Replace("{0}", "365"), messages.Text)
+                            End Sub)
+            RunUntil(Function() screen.Dialogs.Count >= 1)
+        End Using
+    End Sub
+
     ''' <summary>
     ''' After certifying, the family's latest certification signature that already names the participant is used;
     ''' without one the release of information is offered (10438), and No leaves the certification unsigned.

@@ -39,6 +39,16 @@ Namespace Infrastructure.Control
             End Get
         End Property
 
+        ''' <summary>As on .NET, AutoSize leaves a multiline box's size alone (Mono's would shrink it to one line).</summary>
+        Public Overrides Property AutoSize As Boolean
+            Get
+                Return MyBase.AutoSize
+            End Get
+            Set(ByVal value As Boolean)
+                MyBase.AutoSize = value AndAlso Not Multiline
+            End Set
+        End Property
+
         Protected Overrides Sub OnTextChanged(ByVal e As System.EventArgs)
             MyBase.OnTextChanged(e)
             MarkLinks()
