@@ -89,6 +89,23 @@ Public Class TerminationTests
     End Function
 #End Region
 
+    ''' <summary>Moving from Mateo's termination to Elena, who has none, leaves the termination's fields blank.</summary>
+    <Fact>
+    Public Sub AParticipantWithoutTerminationsShowsBlankTerminationFields()
+        Using screen As New CertificationScreen()
+            screen.ShowParticipant("Mateo")
+            Dim reason As WICComboBox = screen.Find(Of WICComboBox)("cboTerminationReason")
+            Dim effective As WICDateTimePicker = screen.Find(Of WICDateTimePicker)("dtmTerminationEffectiveDate")
+            Assert.NotEqual(-1, reason.SelectedIndex)
+            screen.ShowParticipant("Elena")
+
+            Assert.Equal(0, Navigator(screen).BindingSource.Count)
+            Assert.Equal(-1, reason.SelectedIndex)
+            Assert.Null(effective.NullableOffset)
+            Assert.Equal("", screen.Find(Of Label)("lblTerminationstaffmemberdata").Text)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TerminatingACertificationEndsTheApplicationWithStatusTAndIsSaved()
         Using screen As New CertificationScreen()

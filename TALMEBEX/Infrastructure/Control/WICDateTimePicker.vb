@@ -136,6 +136,8 @@ Namespace Infrastructure.Control
             Else
                 MyBase.CustomFormat = If(_usingShortDate, Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern, _customFormat)
             End If
+            ' Mono's picker does not draw itself again when only its format changes.
+            Invalidate()
         End Sub
 
         Private Sub Saved()

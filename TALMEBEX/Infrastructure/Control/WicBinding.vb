@@ -33,6 +33,22 @@ Namespace Infrastructure.Control
             ' Mono's Binding constructors drop formattingEnabled, so it is set again here.
             Me.FormattingEnabled = formattingEnabled
             DataSourceNullValue = Nothing
+            Dim source As BindingSource = TryCast(DataSource, BindingSource)
+            If source IsNot Nothing Then AddHandler source.ListChanged, AddressOf ShowNothingWhileEmpty
+        End Sub
+
+        ''' <summary>
+        ''' While the list is empty the control shows Nothing (a blank text or date, no selection), as .NET's binding
+        ''' does when there is no current record; Mono's leaves the last record's value on screen.
+        ''' </summary>
+        Private Sub ShowNothingWhileEmpty(ByVal sender As Object, ByVal e As EventArgs)
+            If DirectCast(sender, BindingSource).Count > 0 OrElse Control Is Nothing Then Return
+            If TypeOf Control Is ListControl AndAlso PropertyName = "SelectedValue" Then
+                ' Mono's SelectedValue refuses Nothing; .NET's selects nothing.
+                DirectCast(Control, ListControl).SelectedIndex = -1
+            Else
+                System.ComponentModel.TypeDescriptor.GetProperties(Control)(PropertyName).SetValue(Control, Nothing)
+            End If
         End Sub
 
         Protected Overrides Sub OnFormat(ByVal cevent As ConvertEventArgs)
