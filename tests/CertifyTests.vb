@@ -79,6 +79,8 @@ Public Class CertifyTests
             Assert.Equal("CERT", mateo.CurrentApplication.CurrentParticipantStatus.ChangeReasonCd.Trim())
             Assert.Equal("A", DirectCast(CertificationScreen.GetField(screen.View, "lblWICStatusData"), Control).Text.Trim())
             Assert.Equal(cert.CertificationEndDt.ToString("MM/dd/yyyy"), DirectCast(CertificationScreen.GetField(screen.View, "lblCertEndData"), Control).Text)
+            ' The server names the signed-in staff member (the tests' data file's Dana Reyes) behind the snapshot's staff ID.
+            Assert.Equal("Dana Reyes", cert.CertificationSnapshot.Certstaffname)
 
             Dim data As JToken = JToken.ReadFrom(New Newtonsoft.Json.JsonTextReader(New StringReader(File.ReadAllText(screen.DataFile))) With {.DateParseHandling = Newtonsoft.Json.DateParseHandling.DateTimeOffset})
             Dim saved As JToken = data.SelectToken(String.Format("$..cCertificationList[?(@.ID == '{0}')]", cert.ID))

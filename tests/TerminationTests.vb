@@ -116,6 +116,7 @@ Public Class TerminationTests
             Assert.Empty(Messages(screen))
             screen.Save()
 
+            Assert.Equal("Dana Reyes", screen.Find(Of Label)("lblTerminationstaffmemberdata").Text)
             Assert.Equal({MessageText(screen, 10414, "Certification Termination")}, screen.Dialogs)
             Dim sofia As cParticipant = Saved(screen, "Sofia")
             Dim term As cCertificationTermination = sofia.SortedCertificationList.Single().cCertificationTerminationList.Single()

@@ -72,6 +72,12 @@ Namespace ClinicServer
             End SyncLock
         End Function
 
+        ''' <summary>"First Last" of the staff member; empty for an ID the data file does not know.</summary>
+        Public Function StaffName(ByVal id As Guid) As String
+            Dim member As StaffMember = Staff.FirstOrDefault(Function(s) s.ID = id)
+            Return If(member Is Nothing, String.Empty, (member.FirstName & " " & member.LastName).Trim())
+        End Function
+
         ''' <summary>
         ''' Stores a copy of the family in place of the one with its ID (or as a new one) and writes the file.
         ''' </summary>

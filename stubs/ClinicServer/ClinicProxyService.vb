@@ -15,16 +15,19 @@ Namespace ClinicServer
 
         ''' <summary>
         ''' A fresh copy of the stored family, or Nothing for an unknown ID. Each certification comes with the
-        ''' snapshot taken for it (its family member's latest stored one with the same start date), as the
-        ''' server's family does.
+        ''' snapshot taken for it (its family member's latest stored one with the same start date), and each
+        ''' termination with the name of the staff member who recorded it, as the server's family does.
         ''' </summary>
         Public Function GetBenefitFamily(ByVal familyId As Guid) As cBenefitFamily Implements IClinicProxyService.GetBenefitFamily
             Dim family As cBenefitFamily = _database.GetFamily(familyId)
             If family Is Nothing Then Return Nothing
             For Each member As cFamilyMember In family.cFamilyMemberList.Where(Function(m) m.Participant IsNot Nothing)
-                Dim snapshots As List(Of cCertificationSnapshot) = _database.GetSnapshots(member.ID)
+                Dim snapshots As List(Of cCertificationSnapshot) = GetSnapshots(member.ID)
                 For Each certification As cCertification In member.Participant.cApplicationList.SelectMany(Function(a) a.cCertificationList)
                     certification.CertificationSnapshot = snapshots.LastOrDefault(Function(s) s.CertificationStartDt.HasValue AndAlso s.CertificationStartDt.Value.Date = certification.StartDt.Date)
+                    For Each termination As cCertificationTermination In certification.cCertificationTerminationList
+                        termination.InsertStaff = StaffName(termination.InsertStfpID, termination.InsertStaff)
+                    Next
                 Next
             Next
             Return family
@@ -44,7 +47,30 @@ Namespace ClinicServer
         End Function
 
         Public Function GetCertificationSnapshotsByFamilyMemberId(ByVal familyMemberId As Guid) As ClientList(Of cCertificationSnapshot) Implements IClinicProxyService.GetCertificationSnapshotsByFamilyMemberId
-            Return New ClientList(Of cCertificationSnapshot)(_database.GetSnapshots(familyMemberId))
+            Return New ClientList(Of cCertificationSnapshot)(GetSnapshots(familyMemberId))
+        End Function
+
+        ''' <summary>
+        ''' Copies of the family member's stored snapshots with the names of the staff members behind their staff IDs,
+        ''' as the server's query joined with the staff gives them.
+        ''' </summary>
+        Private Function GetSnapshots(ByVal familyMemberId As Guid) As List(Of cCertificationSnapshot)
+            Dim snapshots As List(Of cCertificationSnapshot) = _database.GetSnapshots(familyMemberId)
+            For Each snapshot As cCertificationSnapshot In snapshots
+                snapshot.Certstaffname = StaffName(snapshot.CertStfpID, snapshot.Certstaffname)
+                snapshot.Idstaffname = StaffName(snapshot.IDStfpID, snapshot.Idstaffname)
+                snapshot.Incstaffname = StaffName(snapshot.IncStfpID, snapshot.Incstaffname)
+                snapshot.AdjEligstaffname = StaffName(snapshot.EligStfpID, snapshot.AdjEligstaffname)
+                snapshot.Anthrostaffname = StaffName(snapshot.AnthStfpID, snapshot.Anthrostaffname)
+                snapshot.BWstaffname = StaffName(snapshot.BWStfpID, snapshot.BWstaffname)
+            Next
+            Return snapshots
+        End Function
+
+        ''' <summary>The name of the staff member with that ID; the name stored when the data file has no such staff member.</summary>
+        Private Function StaffName(ByVal id As Guid, ByVal stored As String) As String
+            Dim name As String = _database.StaffName(id)
+            Return If(name.Length = 0, stored, name)
         End Function
 
         ''' <summary>

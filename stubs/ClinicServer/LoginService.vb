@@ -19,9 +19,7 @@ Namespace TALMEBEX.LoginController.Services
         ''' "First Last" of the staff member; empty for an ID the data file does not know.
         ''' </summary>
         Public Function GetUserName(ByVal id As Guid) As String Implements ILoginService.GetUserName
-            Dim staff As StaffMember = Database.Staff.FirstOrDefault(Function(s) s.ID = id)
-            If staff Is Nothing Then Return String.Empty
-            Return (staff.FirstName & " " & staff.LastName).Trim()
+            Return Database.StaffName(id)
         End Function
 
         ''' <summary>
