@@ -104,10 +104,7 @@ Namespace Infrastructure.Control
 
         Protected Overrides Sub WndProc(ByRef m As Message)
             ' While read-only, key presses, clicks and the mouse wheel never reach the list.
-            Select Case m.Msg
-                Case &H100, &H102, &H201, &H203, &H20A
-                    If [ReadOnly] Then Return
-            End Select
+            If [ReadOnly] AndAlso IsUserInput(m) Then Return
             MyBase.WndProc(m)
         End Sub
     End Class
