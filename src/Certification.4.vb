@@ -74,7 +74,7 @@ Partial Public Class Certification
         dtmReinstateDate.ReadOnly = value
         dtmReinstateDate.TabStop = Not value
         dtmTerminationEffectiveDate.ReadOnly = value
-        dtmTerminationEffectiveDate.TabStop = value
+        dtmTerminationEffectiveDate.TabStop = Not value
 
         extbase.SetRequired(Me.lblTerminationEffectiveDate, Not value)
         extbase.SetRequired(Me.lblTerminationReason, Not value)
@@ -349,6 +349,10 @@ Partial Public Class Certification
                         _canDelete = False
 
                     End If
+                Else
+                    _canAdd = False
+                    _canEdit = False
+                    _canDelete = False
                 End If
             End If
 
@@ -434,6 +438,7 @@ Partial Public Class Certification
                     ' locks once a saved termination is effective today or earlier.
                     Case "NOFB", "DUAL", "DCOM", "D", "NOFM"
                         dtmTerminationEffectiveDate.ReadOnly = True
+                        [readOnly] = If(Not CurrentCertTerm.isNew AndAlso CurrentCertTerm.EffectiveDt.Date <= Date.Now.Date, True, False)
                     Case Else
                         [readOnly] = If(Not CurrentCertTerm.isNew AndAlso CurrentCertTerm.EffectiveDt.Date <= Date.Now.Date, True, False)
                         dtmTerminationEffectiveDate.ReadOnly = [readOnly]
@@ -554,7 +559,7 @@ Partial Public Class Certification
                 ' This is a reference comparison. When both lookups return the same status object,
                 ' it still belongs to the surviving termination and is kept.
                 If currentTermStatus IsNot futureTermStatus Then
-                    If Not currentTermStatus.isNew Then
+                    If currentTermStatus IsNot Nothing AndAlso Not currentTermStatus.isNew Then
                         app.cParticipantStatusDeletedList.Add(currentTermStatus)
                     End If
                     app.cParticipantStatusList.Remove(currentTermStatus)

@@ -536,9 +536,10 @@ Partial Public Class Certification
     End Function
 
     Private Sub CreateWicStatusforFutureCertificationTermination()
-        ' A status is added only when the two terminations differ in date. An existing status
-        ' at the same moment is reused, and then the application end date is left as it is.
-        If Not CompareWICStatusOnCertificationTerminations() Then
+        ' A status is added only when the latest certification has a termination and the two
+        ' terminations differ in date. An existing status at the same moment is reused, and then
+        ' the application end date is left as it is.
+        If Not CompareWICStatusOnCertificationTerminations() AndAlso CurrentParticipant.LatestCertificationTermination IsNot Nothing Then
             Dim application As cApplication = GetApplication()
             Dim certTermination As cCertificationTermination = CurrentParticipant.LatestCertificationTermination
             Dim currentStatus As cParticipantStatus = application.cParticipantStatusList.Where(Function(ps) ps.RecordedDt = certTermination.EffectiveDt).Select(Function(ps) ps).FirstOrDefault

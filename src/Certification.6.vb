@@ -76,9 +76,9 @@ Partial Public Class Certification
 
             Dim tempdtm As DateTime = dtmReinstateDate.Value
 
-            ' An unsaved status row exists, so it is filled in as the reinstatement. Otherwise
-            ' UpdateApplication adds the REIN change.
-            If counter = 1 Then
+            ' An unsaved status row exists and a termination is shown, so the row is filled in as
+            ' the reinstatement. Otherwise UpdateApplication adds the REIN change.
+            If counter = 1 AndAlso CurrentCertTerm IsNot Nothing Then
                 If GetApplication() IsNot Nothing Then
                     ' Clearing the end date reopens the application.
                     GetApplication.ApplicationEndDt = Nothing

@@ -140,7 +140,7 @@ Partial Public Class Certification
 
             Dim reinstatestat As cParticipantStatus
 
-            If Not CurrentParticipant Is Nothing Then
+            If Not CurrentParticipant Is Nothing AndAlso CurrentCertTerm IsNot Nothing Then
                 ' DateTime.MinValue is treated the same as no reinstate date.
                 If Not CurrentCertTerm.ReinstateDt Is Nothing AndAlso Not CurrentCertTerm.ReinstateDt.Value.DateTime.Equals(DateTime.MinValue) Then
 
@@ -188,11 +188,13 @@ Partial Public Class Certification
 
 
                 ' The active status for a fulfilled application is dated now with reason CERT.
-                Dim appstat As cParticipantStatus = New cParticipantStatus(True, currentapp.ID)
-                appstat.RecordedDt = DateTimeOffset.Now
-                appstat.WICStatusCd = "A".AssignCode
-                appstat.ChangeReasonCd = "CERT".AssignCode
-                currentapp.cParticipantStatusList.Add(appstat)
+                If currentapp IsNot Nothing Then
+                    Dim appstat As cParticipantStatus = New cParticipantStatus(True, currentapp.ID)
+                    appstat.RecordedDt = DateTimeOffset.Now
+                    appstat.WICStatusCd = "A".AssignCode
+                    appstat.ChangeReasonCd = "CERT".AssignCode
+                    currentapp.cParticipantStatusList.Add(appstat)
+                End If
             End If
 
         End If
@@ -627,7 +629,7 @@ Partial Public Class Certification
                 Try
                     If Not _presenter.WorkItem Is Nothing Then
                         If Not _presenter.WorkItem.Workspaces("ModalWindows") Is Nothing Then
-                            If CType(_presenter.WorkItem.Workspaces("ModalWindows").ActiveSmartPart, ProvisionalCertificationResults) Is Nothing Then
+                            If TryCast(_presenter.WorkItem.Workspaces("ModalWindows").ActiveSmartPart, ProvisionalCertificationResults) Is Nothing Then
                                 _bIsContinue = False
                             End If
                         End If

@@ -133,12 +133,14 @@ Public Class TerminationRuleTests
     ''' Sofia also has a certification from 10/01/2027 on her application. Terminating the current one terminates that
     ''' future one too (at its start), each with its T status, the application ending with the later. Deleting either
     ''' termination (the future one listed first, position 0) removes its status only: the other stays, and the
-    ''' application then ends when it does.
+    ''' application then ends when it does, also when the deleted one had no status or the other is moved afterwards.
     ''' </summary>
     <Theory>
-    <InlineData(0)>
-    <InlineData(1)>
-    Public Sub DeletingOneOfTheTerminationsOfACurrentAndAFutureCertification(ByVal position As Integer)
+    <InlineData(0, "")>
+    <InlineData(1, "")>
+    <InlineData(0, "without its status")>
+    <InlineData(0, "then the other moved")>
+    Public Sub DeletingOneOfTheTerminationsOfACurrentAndAFutureCertification(ByVal position As Integer, ByVal change As String)
         Using screen As CertificationScreen = CertificationScreen.WithData(
             Sub(data)
                 Dim certifications As JArray = DirectCast(data.SelectToken("Families[0].cFamilyMemberList[?(@.FirstName == 'Sofia')].Participant.cApplicationList[0].cCertificationList"), JArray)
@@ -155,13 +157,22 @@ Public Class TerminationRuleTests
             screen.Save()
 
             screen.Source("bsAllCertification").Position = position
+            If change = "without its status" Then
+                Dim deleted As cCertificationTermination = DirectCast(screen.Source("bsCertTerm").Current, cCertificationTermination)
+                DirectCast(screen.Source("bsParticipant").Current, cParticipant).cApplicationList.Single().cParticipantStatusList.RemoveAll(Function(s) s.RecordedDt = deleted.EffectiveDt)
+            End If
             screen.WhenDialog(DialogResult.Yes)
             Termination.Press(Termination.Navigator(screen).BindingNavigatorDeleteItem)
+            If change = "then the other moved" Then
+                screen.Source("bsAllCertification").Position = 1
+                Termination.Press(Termination.Navigator(screen).BindingNavigatorEditItem)
+                Termination.EnterDate(screen, "dtmTerminationEffectiveDate", Date.Today.AddDays(5))
+            End If
             screen.Save()
 
             Dim saved As cApplication = Termination.Saved(screen, "Sofia").cApplicationList.Single()
             Dim kept As cCertificationTermination = saved.cCertificationList.SelectMany(Function(c) c.cCertificationTerminationList).Single()
-            Assert.Equal(If(position = 0, Date.Today.AddDays(30), New Date(2027, 10, 1)), kept.EffectiveDt.Date)
+            Assert.Equal(If(change = "then the other moved", Date.Today.AddDays(5), If(position = 0, Date.Today.AddDays(30), New Date(2027, 10, 1))), kept.EffectiveDt.Date)
             Assert.Equal(kept.EffectiveDt, saved.cParticipantStatusList.Single(Function(s) s.WICStatusCd.Trim() = "T").RecordedDt)
             Assert.Equal(kept.EffectiveDt, saved.ApplicationEndDt)
         End Using
