@@ -1562,8 +1562,9 @@ Public Class CertificationPresenter
 
                 If Not Me.participant.CurrentApplication.CurrentCertificationWithinRange Is Nothing Then
                     certReq.CertificationStartDt = Me.participant.CurrentApplication.CurrentCertificationWithinRange.StartDt
+                Else
+                    certReq.CertificationStartDt = Date.Now.Date
                 End If
-                certReq.CertificationStartDt = Date.Now.Date
             End If
 
             certReq.FIIssuancecd = Me.participant.FIIssuanceCd
@@ -2099,7 +2100,7 @@ Public Class CertificationPresenter
             End If
 
             If IsEqual(type, "F") Then
-                If Not cert.CertificationSnapshot Is Nothing AndAlso Not CurrentCertificationSnapShot Is Nothing Then
+                If cert.CertificationSnapshot Is Nothing AndAlso Not CurrentCertificationSnapShot Is Nothing Then
                     For Each snapshot As cCertificationSnapshot In CurrentCertificationSnapShot.cCertificationSnapshotList
                         If snapshot.CertificationStartDt IsNot Nothing Then
                             If snapshot.CertificationStartDt.Value.Date.Equals(cert.StartDt.Date) Then
@@ -2137,9 +2138,9 @@ Public Class CertificationPresenter
                                                     AndAlso If(String.IsNullOrWhiteSpace(cs.ProofOfIncCd), Not String.IsNullOrWhiteSpace(cs.ProofOfAdjunctEligCd), True), True, False)
 
                     If cs.IncDetailRecordedDt IsNot Nothing Then
-                        certReq.ResidencyCollectedDate = cs.IncDetailRecordedDt.Value
+                        certReq.IncomeCollectedDate = cs.IncDetailRecordedDt.Value
                     Else
-                        certReq.ResidencyCollectedDate = New DateTimeOffset(Date.MinValue.Date)
+                        certReq.IncomeCollectedDate = New DateTimeOffset(Date.MinValue.Date)
                     End If
                 End If
             End If
@@ -2949,22 +2950,22 @@ Public Class CertificationPresenter
     ''' </summary>
     Public Function GetByteFromImage(ByVal img As Image) As Byte()
 
-        Dim ms As New MemoryStream
-        Dim bmpImage As New Bitmap(img)
+        Using ms As New MemoryStream, bmpImage As New Bitmap(img)
 
-        bmpImage.Save(ms, System.Drawing.Imaging.ImageFormat.Bmp)
+            bmpImage.Save(ms, System.Drawing.Imaging.ImageFormat.Bmp)
 
-        Return ms.ToArray()
+            Return ms.ToArray()
+        End Using
 
     End Function
     Public Function GetImageFromByte(ByVal bytePicture As Byte()) As Image
         Dim retImage As Image
-        Using ms As New MemoryStream(bytePicture, 0, bytePicture.Length)
-            ' Write the data to the stream.
-            ms.Write(bytePicture, 0, bytePicture.Length)
-            ' Set the image data to the image.
-            retImage = Image.FromStream(ms, True)
-        End Using
+        ' The stream stays open, because the image reads from it for as long as it is used.
+        Dim ms As New MemoryStream(bytePicture, 0, bytePicture.Length)
+        ' Write the data to the stream.
+        ms.Write(bytePicture, 0, bytePicture.Length)
+        ' Set the image data to the image.
+        retImage = Image.FromStream(ms, True)
         Return retImage
     End Function
 

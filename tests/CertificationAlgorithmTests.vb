@@ -82,6 +82,20 @@ Public Class CertificationAlgorithmTests
     End Sub
 
     ''' <summary>
+    ''' The request starts with the certification in range of the current application (Sofia's of 09/20/2026), or today
+    ''' where there is none (Mateo's new application).
+    ''' </summary>
+    <Theory>
+    <InlineData("Sofia", "2026-09-20")>
+    <InlineData("Mateo", Nothing)>
+    Public Sub TheRequestStartsWithTheCertificationInRange(ByVal firstName As String, ByVal start As String)
+        Using screen As New CertificationScreen()
+            screen.Presenter.participant = screen.ShowParticipant(firstName)
+            Assert.Equal(If(start Is Nothing, Date.Today, Date.Parse(start)), screen.Presenter.CreateCertificationRequest("R").CertificationStartDt.Date)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' The tests' data file has three guidelines for a household of 9: effective in 2024, in 2027 (not yet) and in
     ''' 2026, the one in effect. Both presenters give its amount for the pay period (A, M, S, B, W; none is annual),
     ''' and 0 for another code or a household size without a guideline.

@@ -13,6 +13,7 @@ Public Class FulfillTests
     Public Sub FulfillingAProvisionalCertificationWithItsProofsMakesTheApplicationRegular()
         Using screen As New CertificationScreen()
             Dim elena As cParticipant = screen.ShowParticipant("Elena")
+            Dim snapshot As cCertificationSnapshot = elena.CurrentCertification.CertificationSnapshot
             Dim result As String = Nothing
             screen.WhenDialog(Sub(window)
                                   result = screen.Find(Of Label)("lblResultData", window).Text
@@ -27,18 +28,28 @@ Public Class FulfillTests
             Dim status As cParticipantStatus = elena.CurrentParticipantStatus
             Assert.Equal({"A", "CERT"}, {status.WICStatusCd.Trim(), status.ChangeReasonCd.Trim()})
             Assert.Equal("Regular", DirectCast(CertificationScreen.GetField(screen.View, "lblApplicationTypeData"), Label).Text)
+            ' The proofs were read from the snapshot the certification already had, not from one loaded again.
+            Assert.Same(snapshot, elena.CurrentCertification.CertificationSnapshot)
+
+            ' Leaving the reinstate date while Elena has no termination changes nothing.
+            screen.Find(Of Control)("dtmReinstateDate").Focus()
+            DirectCast(CertificationScreen.GetField(screen.View, "txtFocus"), Control).Focus()
+            Windows.Forms.Application.DoEvents()
+            Assert.Equal({"A", "CERT"}, {status.WICStatusCd.Trim(), status.ChangeReasonCd.Trim()})
+            Assert.Empty(screen.Dialogs.Skip(1))
         End Using
     End Sub
 
     ''' <summary>
     ''' The proofs come from the certification's snapshot: identity needs its code and a recorded date by today, residency
-    ''' its code, income its recorded date and a proof of income or, failing that, of adjunctive eligibility. A missing
+    ''' its code and a recorded date, income its recorded date and a proof of income or, failing that, of adjunctive eligibility. A missing
     ''' proof fails with its message and leaves the application provisional.
     ''' </summary>
     <Theory>
     <InlineData("ProofOfIdentityCd", Nothing, Nothing, "15116")>
     <InlineData("EligRecordedDt", "2027-06-01T00:00:00-06:00", Nothing, "15116")>
     <InlineData("ProofOfAddressCd", " ", Nothing, "15117")>
+    <InlineData("ResidencyRecordedDt", Nothing, Nothing, "15117")>
     <InlineData("ProofOfIncCd", Nothing, Nothing, "15118")>
     <InlineData("ProofOfIncCd", Nothing, "MCAR", "")>
     Public Sub FulfillingNeedsEveryProofInTheSnapshot(ByVal field As String, ByVal value As String, ByVal adjunctProof As String, ByVal missing As String)

@@ -91,6 +91,7 @@ Namespace CertificationAlgorithmController.Interface.BusinessEntities
         Public Property ResidenceExist As Boolean
         Public Property ResidencyCollectedDate As DateTimeOffset
         Public Property IncomeExist As Boolean
+        Public Property IncomeCollectedDate As DateTimeOffset
 
         'system parameters
         Public Property MaxInfantDays As Integer
