@@ -30,6 +30,7 @@ Partial Public Class CertificationSummary
             ' window.
             Me.TopLevel = False
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
@@ -102,8 +103,8 @@ Partial Public Class CertificationSummary
             ' carry over when dates are missing.
             _age = String.Empty
             _gaAge = String.Empty
-            _ageInMonths = _presenter.CurrentParticipant.AgeInMonths
             If _presenter.CurrentParticipant IsNot Nothing Then
+                _ageInMonths = _presenter.CurrentParticipant.AgeInMonths
                 If _presenter.CurrentParticipant.CurrentParticipantType IsNot Nothing Then
                     ' The type code is trimmed and upper-cased before comparing. Code "I" shows
                     ' weight in pounds and ounces, and every other type shows it in quarter

@@ -177,6 +177,8 @@ Partial Public Class CertificationSummary
                 ' 8.5 in.
                 IncrementPage(sender, e, yPosition, endSection)
             End If
+            captionFont.Dispose()
+            textFont.Dispose()
         End If
     End Sub
 
@@ -263,6 +265,9 @@ Partial Public Class CertificationSummary
                 ' The page-break check runs only after the whole value is drawn.
                 IncrementPage(sender, e, yPosition, False)
             End If
+            txtTemp.Dispose()
+            captionFont.Dispose()
+            textFont.Dispose()
         End If
     End Sub
 
@@ -304,6 +309,8 @@ Partial Public Class CertificationSummary
             If yPosition > 8.5 Then
                 IncrementPage(sender, e, yPosition, False)
             End If
+            captionFont.Dispose()
+            textFont.Dispose()
         End If
     End Sub
 
@@ -396,6 +403,7 @@ Partial Public Class CertificationSummary
             End If
 
         End With
+        captionFont.Dispose()
 
     End Sub
 

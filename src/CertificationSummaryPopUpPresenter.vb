@@ -149,7 +149,7 @@ Public WriteOnly Property SystemParmService() As TALMEBEX.SystemParameterControl
 
     Public ReadOnly Property CurrentFamilyMember() As TALMEBEX.ClinicServicesDataModule.Interface.BusinessEntities.cFamilyMember
         Get
-            Return _dataModule.CurrentParticipant.FamilyMember
+            Return If(_dataModule.CurrentParticipant Is Nothing, Nothing, _dataModule.CurrentParticipant.FamilyMember)
         End Get
     End Property
 

@@ -74,7 +74,7 @@ Public Class ProvisionalCertificationResults
                     txtMessageData.Text = errorstring
                 End If
                 If _presenter.Warnings.Count > 0 Then
-                    txtMessageData.Text = errorstring
+                    txtMessageData.Text = errorstring & warningstring
                 End If
 
                 lblResultData.Text = "Failed"
@@ -224,7 +224,7 @@ Public Class ProvisionalCertificationResults
 
             Me.txtMessageData.Dock = DockStyle.None
             txtMessageData.AutoSize = True
-            For Each item As TALMEBEX.ErrorMessageController.Interface.BusinessEntities.cErrorMessage In errorvalues
+            For Each item As TALMEBEX.ErrorMessageController.Interface.BusinessEntities.cErrorMessage In err
                 errorstring = errorstring & "● " & item.PublicErrorDc + System.Environment.NewLine
             Next
 
