@@ -159,7 +159,7 @@ Public Class TerminationRuleTests
             screen.Source("bsAllCertification").Position = position
             If change = "without its status" Then
                 Dim deleted As cCertificationTermination = DirectCast(screen.Source("bsCertTerm").Current, cCertificationTermination)
-                DirectCast(screen.Source("bsParticipant").Current, cParticipant).cApplicationList.Single().cParticipantStatusList.RemoveAll(Function(s) s.RecordedDt = deleted.EffectiveDt)
+                Member(screen, "Sofia").cApplicationList.Single().cParticipantStatusList.RemoveAll(Function(s) s.RecordedDt = deleted.EffectiveDt)
             End If
             screen.WhenDialog(DialogResult.Yes)
             Termination.Press(Termination.Navigator(screen).BindingNavigatorDeleteItem)
