@@ -109,14 +109,14 @@ Partial Class CertificationSummary
         Me.grpAddress = New System.Windows.Forms.GroupBox()
         Me.lblStateData = New System.Windows.Forms.Label()
         Me.lblResidencyDateData = New System.Windows.Forms.Label()
-        Me.Label7 = New System.Windows.Forms.Label()
+        Me.lblResidencyDate = New System.Windows.Forms.Label()
         Me.lblResidencyProofData = New System.Windows.Forms.Label()
-        Me.Label5 = New System.Windows.Forms.Label()
+        Me.lblZipCodeData = New System.Windows.Forms.Label()
         Me.lblResidencyProof = New System.Windows.Forms.Label()
-        Me.Label4 = New System.Windows.Forms.Label()
-        Me.Label3 = New System.Windows.Forms.Label()
-        Me.Label2 = New System.Windows.Forms.Label()
-        Me.Label1 = New System.Windows.Forms.Label()
+        Me.lblZipCode = New System.Windows.Forms.Label()
+        Me.lblCounty = New System.Windows.Forms.Label()
+        Me.lblCountyData = New System.Windows.Forms.Label()
+        Me.lblState = New System.Windows.Forms.Label()
         Me.lblCityData = New System.Windows.Forms.Label()
         Me.lblCity = New System.Windows.Forms.Label()
         Me.lblAddressLine1Data = New System.Windows.Forms.Label()
@@ -133,7 +133,7 @@ Partial Class CertificationSummary
         Me.lblIdentityRecordDateData = New System.Windows.Forms.Label()
         Me.lblIdentityRecordDate = New System.Windows.Forms.Label()
         Me.grpCertification = New System.Windows.Forms.GroupBox()
-        Me.CertCategoryData = New System.Windows.Forms.Label()
+        Me.lblCertCategoryData = New System.Windows.Forms.Label()
         Me.lblCertCategory = New System.Windows.Forms.Label()
         Me.lblMissingProofData = New System.Windows.Forms.Label()
         Me.lblMissingProof = New System.Windows.Forms.Label()
@@ -1308,14 +1308,14 @@ Partial Class CertificationSummary
         '
         Me.grpAddress.Controls.Add(Me.lblStateData)
         Me.grpAddress.Controls.Add(Me.lblResidencyDateData)
-        Me.grpAddress.Controls.Add(Me.Label7)
+        Me.grpAddress.Controls.Add(Me.lblResidencyDate)
         Me.grpAddress.Controls.Add(Me.lblResidencyProofData)
-        Me.grpAddress.Controls.Add(Me.Label5)
+        Me.grpAddress.Controls.Add(Me.lblZipCodeData)
         Me.grpAddress.Controls.Add(Me.lblResidencyProof)
-        Me.grpAddress.Controls.Add(Me.Label4)
-        Me.grpAddress.Controls.Add(Me.Label3)
-        Me.grpAddress.Controls.Add(Me.Label2)
-        Me.grpAddress.Controls.Add(Me.Label1)
+        Me.grpAddress.Controls.Add(Me.lblZipCode)
+        Me.grpAddress.Controls.Add(Me.lblCounty)
+        Me.grpAddress.Controls.Add(Me.lblCountyData)
+        Me.grpAddress.Controls.Add(Me.lblState)
         Me.grpAddress.Controls.Add(Me.lblCityData)
         Me.grpAddress.Controls.Add(Me.lblCity)
         Me.grpAddress.Controls.Add(Me.lblAddressLine1Data)
@@ -1352,15 +1352,15 @@ Partial Class CertificationSummary
         Me.lblResidencyDateData.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.lblResidencyDateData.UseMnemonic = False
         '
-        'Label7
+        'lblResidencyDate
         '
-        Me.Label7.Location = New System.Drawing.Point(2, 21)
-        Me.Label7.Name = "Label7"
-        Me.Label7.Size = New System.Drawing.Size(138, 13)
-        Me.Label7.TabIndex = 23
-        Me.Label7.Text = "Residency Record Date:"
-        Me.Label7.TextAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.Label7.UseMnemonic = False
+        Me.lblResidencyDate.Location = New System.Drawing.Point(2, 21)
+        Me.lblResidencyDate.Name = "lblResidencyDate"
+        Me.lblResidencyDate.Size = New System.Drawing.Size(138, 13)
+        Me.lblResidencyDate.TabIndex = 23
+        Me.lblResidencyDate.Text = "Residency Record Date:"
+        Me.lblResidencyDate.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.lblResidencyDate.UseMnemonic = False
         '
         'lblResidencyProofData
         '
@@ -1373,16 +1373,16 @@ Partial Class CertificationSummary
         Me.lblResidencyProofData.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.lblResidencyProofData.UseMnemonic = False
         '
-        'Label5
+        'lblZipCodeData
         '
-        Me.Label5.AutoSize = True
-        Me.Label5.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsCertificationSnapshot, "ZipCode", True))
-        Me.Label5.Location = New System.Drawing.Point(145, 156)
-        Me.Label5.MinimumSize = New System.Drawing.Size(156, 13)
-        Me.Label5.Name = "Label5"
-        Me.Label5.Size = New System.Drawing.Size(156, 13)
-        Me.Label5.TabIndex = 21
-        Me.Label5.UseMnemonic = False
+        Me.lblZipCodeData.AutoSize = True
+        Me.lblZipCodeData.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsCertificationSnapshot, "ZipCode", True))
+        Me.lblZipCodeData.Location = New System.Drawing.Point(145, 156)
+        Me.lblZipCodeData.MinimumSize = New System.Drawing.Size(156, 13)
+        Me.lblZipCodeData.Name = "lblZipCodeData"
+        Me.lblZipCodeData.Size = New System.Drawing.Size(156, 13)
+        Me.lblZipCodeData.TabIndex = 21
+        Me.lblZipCodeData.UseMnemonic = False
         '
         'lblResidencyProof
         '
@@ -1394,47 +1394,47 @@ Partial Class CertificationSummary
         Me.lblResidencyProof.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.lblResidencyProof.UseMnemonic = False
         '
-        'Label4
+        'lblZipCode
         '
-        Me.Label4.AutoSize = True
-        Me.Label4.Location = New System.Drawing.Point(87, 156)
-        Me.Label4.Name = "Label4"
-        Me.Label4.Size = New System.Drawing.Size(55, 13)
-        Me.Label4.TabIndex = 20
-        Me.Label4.Text = "ZIP Code:"
-        Me.Label4.UseMnemonic = False
+        Me.lblZipCode.AutoSize = True
+        Me.lblZipCode.Location = New System.Drawing.Point(87, 156)
+        Me.lblZipCode.Name = "lblZipCode"
+        Me.lblZipCode.Size = New System.Drawing.Size(55, 13)
+        Me.lblZipCode.TabIndex = 20
+        Me.lblZipCode.Text = "ZIP Code:"
+        Me.lblZipCode.UseMnemonic = False
         '
-        'Label3
+        'lblCounty
         '
-        Me.Label3.AutoSize = True
-        Me.Label3.Location = New System.Drawing.Point(94, 120)
-        Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(46, 13)
-        Me.Label3.TabIndex = 19
-        Me.Label3.Text = "County:"
-        Me.Label3.UseMnemonic = False
+        Me.lblCounty.AutoSize = True
+        Me.lblCounty.Location = New System.Drawing.Point(94, 120)
+        Me.lblCounty.Name = "lblCounty"
+        Me.lblCounty.Size = New System.Drawing.Size(46, 13)
+        Me.lblCounty.TabIndex = 19
+        Me.lblCounty.Text = "County:"
+        Me.lblCounty.UseMnemonic = False
         '
-        'Label2
+        'lblCountyData
         '
-        Me.Label2.AutoEllipsis = True
-        Me.Label2.AutoSize = True
-        Me.Label2.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsCertificationSnapshot, "CountyNm", True))
-        Me.Label2.Location = New System.Drawing.Point(145, 120)
-        Me.Label2.MinimumSize = New System.Drawing.Size(156, 13)
-        Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(156, 13)
-        Me.Label2.TabIndex = 18
-        Me.Label2.UseMnemonic = False
+        Me.lblCountyData.AutoEllipsis = True
+        Me.lblCountyData.AutoSize = True
+        Me.lblCountyData.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsCertificationSnapshot, "CountyNm", True))
+        Me.lblCountyData.Location = New System.Drawing.Point(145, 120)
+        Me.lblCountyData.MinimumSize = New System.Drawing.Size(156, 13)
+        Me.lblCountyData.Name = "lblCountyData"
+        Me.lblCountyData.Size = New System.Drawing.Size(156, 13)
+        Me.lblCountyData.TabIndex = 18
+        Me.lblCountyData.UseMnemonic = False
         '
-        'Label1
+        'lblState
         '
-        Me.Label1.AutoSize = True
-        Me.Label1.Location = New System.Drawing.Point(103, 138)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(37, 13)
-        Me.Label1.TabIndex = 17
-        Me.Label1.Text = "State:"
-        Me.Label1.UseMnemonic = False
+        Me.lblState.AutoSize = True
+        Me.lblState.Location = New System.Drawing.Point(103, 138)
+        Me.lblState.Name = "lblState"
+        Me.lblState.Size = New System.Drawing.Size(37, 13)
+        Me.lblState.TabIndex = 17
+        Me.lblState.Text = "State:"
+        Me.lblState.UseMnemonic = False
         '
         'lblCityData
         '
@@ -1601,7 +1601,7 @@ Partial Class CertificationSummary
         '
         'grpCertification
         '
-        Me.grpCertification.Controls.Add(Me.CertCategoryData)
+        Me.grpCertification.Controls.Add(Me.lblCertCategoryData)
         Me.grpCertification.Controls.Add(Me.lblCertCategory)
         Me.grpCertification.Controls.Add(Me.lblMissingProofData)
         Me.grpCertification.Controls.Add(Me.lblMissingProof)
@@ -1623,15 +1623,15 @@ Partial Class CertificationSummary
         Me.grpCertification.TabStop = False
         Me.grpCertification.Text = "Certification"
         '
-        'CertCategoryData
+        'lblCertCategoryData
         '
-        Me.CertCategoryData.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsCertificationSnapshot, "CertificationCategory", True))
-        Me.CertCategoryData.Location = New System.Drawing.Point(146, 58)
-        Me.CertCategoryData.Name = "CertCategoryData"
-        Me.CertCategoryData.Size = New System.Drawing.Size(156, 13)
-        Me.CertCategoryData.TabIndex = 24
-        Me.CertCategoryData.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.CertCategoryData.UseMnemonic = False
+        Me.lblCertCategoryData.DataBindings.Add(New TALMEBEX.Infrastructure.Control.WicBinding("Text", Me.bsCertificationSnapshot, "CertificationCategory", True))
+        Me.lblCertCategoryData.Location = New System.Drawing.Point(146, 58)
+        Me.lblCertCategoryData.Name = "lblCertCategoryData"
+        Me.lblCertCategoryData.Size = New System.Drawing.Size(156, 13)
+        Me.lblCertCategoryData.TabIndex = 24
+        Me.lblCertCategoryData.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.lblCertCategoryData.UseMnemonic = False
         '
         'lblCertCategory
         '

@@ -447,12 +447,12 @@ Partial Public Class CertificationSummary
         sections.Add({grpApplication, lblApplicationType, lblApplicationTypeData, lblApplicationDate, lblApplicationDateData,
             lblVOCLastCertBeginDate, lblVOCLastCertBeginDateData, lblVOCLastCertEndDate, lblVOCLastCertEndDateData})
         sections.Add({grpCertification, lblCertificationStartDate, lblCertificationStartDateData, lblCertificationEndDate, lblCertificationEndDateData,
-            lblCertCategory, CertCategoryData, lblCatEligEndDate, lblCatEligEndDateData, lblCertStaffMember, lblCertStaffMemberData,
+            lblCertCategory, lblCertCategoryData, lblCatEligEndDate, lblCatEligEndDateData, lblCertStaffMember, lblCertStaffMemberData,
             lblProvisionalCert, lblProvisionalCertData, lblMissingProof, lblMissingProofData})
         sections.Add({grpIdentity, lblIdentityRecordDate, lblIdentityRecordDateData, lblIdentityProof, lblIdentityProofData,
             lblPhysicallyPresent, lblPhysicallyPresentData, lblIdentityStaffMember, lblIdentityStaffMemberData})
-        sections.Add({grpAddress, Label7, lblResidencyDateData, lblResidencyProof, lblResidencyProofData, lblAddressEffectiveDate, lblAddressEffectiveDateData,
-            lblAddressLine1, lblAddressLine1Data, lblCity, lblCityData, Label3, Label2, Label1, lblStateData, Label4, Label5})
+        sections.Add({grpAddress, lblResidencyDate, lblResidencyDateData, lblResidencyProof, lblResidencyProofData, lblAddressEffectiveDate, lblAddressEffectiveDateData,
+            lblAddressLine1, lblAddressLine1Data, lblCity, lblCityData, lblCounty, lblCountyData, lblState, lblStateData, lblZipCode, lblZipCodeData})
         sections.Add({grpIncome, lblEconomicUnit, lblEconomicUnitData, lblIncomeRecordDate, lblIncomeRecordDateData, lblYearlyTotalIncome, lblYearlyTotalIncomeData,
             lblHouseholdSizeNumber, lblHouseholdSizeNumberData, lblIncomeProof, lblIncomeProofData, lblIncomeStaffMember, lblIncomeStaffMemberData})
         sections.Add({grpAdjunctEligibility, lblMedicalAssistance, lblMedicalAssistanceData, lblMedicalAssistanceID, lblMedicalAssistanceIDData,

@@ -47,21 +47,17 @@ Partial Public Class CertificationSummary
     ''' next, and also from one print run to the next unless it is reset.
     ''' </summary>
     Friend WithEvents _printDocument As System.Drawing.Printing.PrintDocument
-    ''' <summary>
-    ''' These labels are named Label1 through Label5. Label6 is not declared, and Label7 appears
-    ''' further down.
-    ''' </summary>
-    Friend WithEvents Label5 As System.Windows.Forms.Label
-    Friend WithEvents Label4 As System.Windows.Forms.Label
-    Friend WithEvents Label3 As System.Windows.Forms.Label
-    Friend WithEvents Label2 As System.Windows.Forms.Label
-    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lblZipCodeData As System.Windows.Forms.Label
+    Friend WithEvents lblZipCode As System.Windows.Forms.Label
+    Friend WithEvents lblCounty As System.Windows.Forms.Label
+    Friend WithEvents lblCountyData As System.Windows.Forms.Label
+    Friend WithEvents lblState As System.Windows.Forms.Label
     Friend WithEvents hpHelp As System.Windows.Forms.HelpProvider
     Friend WithEvents lblHematocritData As System.Windows.Forms.Label
     Friend WithEvents lblHematocrit As System.Windows.Forms.Label
-    Friend WithEvents CertCategoryData As System.Windows.Forms.Label
+    Friend WithEvents lblCertCategoryData As System.Windows.Forms.Label
     Friend WithEvents lblCertCategory As System.Windows.Forms.Label
-    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents lblResidencyDate As System.Windows.Forms.Label
     Friend WithEvents lblResidencyDateData As System.Windows.Forms.Label
     Friend WithEvents lblStateData As System.Windows.Forms.Label
 
