@@ -104,7 +104,7 @@ Partial Public Class Certification
     Public Sub MakereadonlyReinstate(ByVal value As Boolean)
         Me.dtmReinstateDate.ReadOnly = value
         Me.cboReinstateReason.ReadOnly = value
-        Me.btnReinstate.Enabled = If(value, False, True)
+        Me.btnReinstate.Enabled = Not value
     End Sub
 
     Public Sub PrepareToClose() Implements ICertification.PrepareToClose
@@ -208,7 +208,7 @@ Partial Public Class Certification
         Dim applicationGuid As Guid
 
         'find the applicationID for the selected CertificationRecord is 
-        If (CType(bsAllCertification.Current, cCertification)) IsNot Nothing Then
+        If bsAllCertification.Current IsNot Nothing Then
             applicationGuid = CType(bsAllCertification.Current, cCertification).App_ID
             hst.Add("ID", applicationGuid)
             tempApplication = Me._presenter.participant.cApplicationList.FindFirstInTheList(hst)
@@ -270,7 +270,7 @@ Partial Public Class Certification
     End Sub
 
     Private Sub SetAccess(ByVal CurrentCertTerm As cCertificationTermination)
-        If CType(bsParticipant.Current, cParticipant) IsNot Nothing Then
+        If bsParticipant.Current IsNot Nothing Then
             Dim access As TALMEBEX.Infrastructure.Interface.IUnitAccess = Nothing
             If CurrentCertTerm IsNot Nothing Then
                 ' Access is checked against the time the termination was inserted, converted to
@@ -409,7 +409,7 @@ Partial Public Class Certification
         MyBase.OnEditItemClick()
 
         ' Reasonneeded follows whether a reinstate date exists on the termination.
-        If CType(bsCertTerm.Current, cCertificationTermination) IsNot Nothing Then
+        If bsCertTerm.Current IsNot Nothing Then
             If CType(bsCertTerm.Current, cCertificationTermination).ReinstateDt IsNot Nothing Then
                 CType(bsCertTerm.Current, cCertificationTermination).Reasonneeded = True
             Else

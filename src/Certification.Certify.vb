@@ -74,8 +74,6 @@ Partial Public Class Certification
                 End If
             Next
 
-            Dim tempdtm As DateTime = dtmReinstateDate.Value
-
             ' An unsaved status row exists and a termination is shown, so the row is filled in as
             ' the reinstatement. Otherwise UpdateApplication adds the REIN change.
             If counter = 1 AndAlso CurrentCertTerm IsNot Nothing Then
@@ -527,7 +525,7 @@ Partial Public Class Certification
         btnModifyEndDate.Enabled = SetModifyCEDButton(participant, application, currentCertOfApp, latestCertOfApp, latestCertOfPartic) AndAlso Not _readOnlySecurity
 
         'DEFECT 2239 toggle certification in case of certification then immediately fullfill disabled.
-        btnFulfillProv.Enabled = CBool((CBool(SetFullFillProvButton(overrideToDisable, participant, application, latestCertOfApp))) AndAlso Not _readOnlySecurity)
+        btnFulfillProv.Enabled = CBool(SetFullFillProvButton(overrideToDisable, participant, application, latestCertOfApp)) AndAlso Not _readOnlySecurity
 
         btnSummary.Enabled = (participant IsNot Nothing)
 

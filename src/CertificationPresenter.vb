@@ -294,7 +294,6 @@ Public Class CertificationPresenter
 
     Friend ReadOnly Property ActiveReinstateReasonCodes() As ClientList(Of cCode)
         Get
-            Dim _ActiveReinstateReasonCodes As New ClientList(Of cCode)
             'Get the list of active ReinstateReasonCodes
             Dim allreinstatereasoncode As ClientList(Of cCode) = ReinstateReasonCodes
             Dim filteredreinstatereasoncode As New ClientList(Of cCode)
@@ -374,7 +373,7 @@ Public Class CertificationPresenter
             Dim SysProofOfAdjEligResult As cSystemParameter
             SysProofOfAdjEligResult = _systemParamService.GetSystemParameter("ClinicServices.Certify.Provisional.ProofOfAdjunctEligibility") ' Code = ProofAdjElg
             If Not String.IsNullOrEmpty(SysProofOfAdjEligResult.CharacterValue) Then
-                ProofOfAdjElig = CStr(SysProofOfAdjEligResult.CharacterValue)
+                ProofOfAdjElig = SysProofOfAdjEligResult.CharacterValue
             End If
 
             Return ProofOfAdjElig
@@ -389,7 +388,7 @@ Public Class CertificationPresenter
 
             SysProofOfIDElgResult = _systemParamService.GetSystemParameter("ClinicServices.Certify.Provisional.ProofOfID") 'code = ProofID
             If Not String.IsNullOrEmpty(SysProofOfIDElgResult.CharacterValue) Then
-                ProofOfID = CStr(SysProofOfIDElgResult.CharacterValue)
+                ProofOfID = SysProofOfIDElgResult.CharacterValue
             End If
 
             Return ProofOfID
@@ -405,7 +404,7 @@ Public Class CertificationPresenter
 
             SysProofOfIncomeElgResult = _systemParamService.GetSystemParameter("ClinicServices.Certify.Provisional.ProofOfIncome") 'Yes No
             If Not String.IsNullOrEmpty(SysProofOfIncomeElgResult.CharacterValue) Then
-                ProofOfInc = CStr(SysProofOfIncomeElgResult.CharacterValue)
+                ProofOfInc = SysProofOfIncomeElgResult.CharacterValue
             End If
 
             Return ProofOfInc
@@ -419,7 +418,7 @@ Public Class CertificationPresenter
 
             SysProofOfAddressResult = _systemParamService.GetSystemParameter("ClinicServices.Certify.Provisional.ProofOfAddress") 'y/n
             If Not String.IsNullOrEmpty(SysProofOfAddressResult.CharacterValue) Then
-                ProofOfAddress = CStr(SysProofOfAddressResult.CharacterValue)
+                ProofOfAddress = SysProofOfAddressResult.CharacterValue
             End If
 
             Return ProofOfAddress
@@ -698,8 +697,7 @@ Public Class CertificationPresenter
     End Sub
 
     Private Function GetUserName(ByVal id As Guid) As String
-        Dim nameOfUser As String = String.Empty
-        Return DirectCast(New TALMEBEX.LoginController.Services.LoginService(), ILoginService).GetUserName(id)
+        Return New TALMEBEX.LoginController.Services.LoginService().GetUserName(id)
     End Function
 #End Region
 #Region "OnViewReady"
@@ -1086,7 +1084,6 @@ Public Class CertificationPresenter
             cert.CurrParticipant = part
             cert.CalendarCycle = _calendarCycle
             cert.IsInvestigtorFamily = isInvestigator(currentBenefitFamily)
-            Dim lastapp As cApplication = part.LatestApplicationRec
 
 
             certResults = Validation.Validate(Of cCertification)(cert)
@@ -3066,7 +3063,6 @@ Public Class CertificationPresenter
     Private Function AssignedCode(ByVal longDescription As String) As String
         Dim assignedCd As String = String.Empty
         If Not String.IsNullOrEmpty(longDescription) Then
-            Dim activeReasonList As New ClientList(Of cCode)
             Dim reason As New cCode
             Dim ReasonList As ClientList(Of cCode) = _codeService.GetCodeList(90, False).cCodeList
             Dim kv As New Hashtable
@@ -3112,17 +3108,11 @@ Public Class CertificationPresenter
 
             Dim participantList = New ClientList(Of cParticipant)
 
-            Dim newParticipantList = New ClientList(Of cParticipant)
-
-            Dim siID As Guid = Guid.Empty
-
-
             ' For a foster child only the current participant is updated. Otherwise the active and
             ' pending participants with no signature record are used, minus names already listed
             ' on the view, compared case-insensitively.
             If Me.participant.FosterChildIn Then 'Foster flow (a parent and an infant in the cert data model)
                 participantList.Add(participant)
-                siID = participant.ID
             Else 'Ensure list does not have participants that already signed
                 Dim tempFamilyParticipantlist = From p In Datamodule.BenefitFamily.GetActiveandPendingParticipantsWithNoSIRecord(False) Where Not View.ListofSigPartNames.Contains(p.FullNameFirstNameFirst.Trim(), StringComparer.CurrentCultureIgnoreCase) Select p
 
@@ -3257,7 +3247,6 @@ Public Class CertificationPresenter
         Dim errorservice As IErrorMessageService = Me.WorkItem.Services.Get(Of IErrorMessageService)()
 
         Dim errorMsgList = New ClientList(Of cErrorMessage)
-        Dim ctrlid As String = String.Empty
 
         Dim term As New ValidationResults()
 
@@ -3292,8 +3281,6 @@ Public Class CertificationPresenter
                 End If
             End If
         Next
-
-        ctrlid = String.Empty
 
         For Each wValRes As WICValidationResult In certempty
             'GetErrorMessageString

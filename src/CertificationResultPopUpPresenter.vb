@@ -475,9 +475,7 @@ Public Class CertificationResultPopUpPresenter
     ''' _loginservice.
     ''' </summary>
     Private Function GetUserName(ByVal id As Guid) As String
-        Dim ErrorMsgs As String = String.Empty
-        Dim instance As ILoginService = New LoginService
-        Return instance.GetUserName(id)
+        Return New LoginService().GetUserName(id)
     End Function
 
     ''' <summary>

@@ -185,7 +185,7 @@ Partial Public Class CertificationSummary
         Dim wholenum As String = String.Empty
         Dim str() As String
         Dim strdec As String = String.Empty
-        Dim decimalnum As Decimal = CDec(0)
+        Dim decimalnum As Decimal = 0
         Dim stval As String = String.Empty
 
         ' Splits the decimal text into whole and fractional parts. When the whole part is "0" it
@@ -207,54 +207,54 @@ Partial Public Class CertificationSummary
         ' gives sixteenths of a pound as ounces: 7.3 falls below 0.3125, so it gives "7-4".
         ' Isweight without inf gives quarter pounds: 7.3 gives "7-1/4". When Isweight is False,
         ' inf is ignored and the result is in eighths of an inch: 30.6 gives "30-2/4".
-        If CType(decimalnum, Double) <> 0 Then
+        If decimalnum <> 0 Then
             If Isweight Then
                 If inf Then
                     Select Case True
-                        Case CType(decimalnum, Double) < 0.0625
+                        Case decimalnum < 0.0625
                             wholenum = ""
-                        Case CType(decimalnum, Double) < 0.125
+                        Case decimalnum < 0.125
                             wholenum = "1"
-                        Case CType(decimalnum, Double) < 0.1875
+                        Case decimalnum < 0.1875
                             wholenum = "2"
-                        Case CType(decimalnum, Double) < 0.25
+                        Case decimalnum < 0.25
                             wholenum = "3"
-                        Case CType(decimalnum, Double) < 0.3125
+                        Case decimalnum < 0.3125
                             wholenum = "4"
-                        Case CType(decimalnum, Double) < 0.375
+                        Case decimalnum < 0.375
                             wholenum = "5"
-                        Case CType(decimalnum, Double) < 0.4375
+                        Case decimalnum < 0.4375
                             wholenum = "6"
-                        Case CType(decimalnum, Double) < 0.5
+                        Case decimalnum < 0.5
                             wholenum = "7"
-                        Case CType(decimalnum, Double) < 0.5625
+                        Case decimalnum < 0.5625
                             wholenum = "8"
-                        Case CType(decimalnum, Double) < 0.625
+                        Case decimalnum < 0.625
                             wholenum = "9"
-                        Case CType(decimalnum, Double) < 0.6875
+                        Case decimalnum < 0.6875
                             wholenum = "10"
-                        Case CType(decimalnum, Double) < 0.75
+                        Case decimalnum < 0.75
                             wholenum = "11"
-                        Case CType(decimalnum, Double) < 0.8125
+                        Case decimalnum < 0.8125
                             wholenum = "12"
-                        Case CType(decimalnum, Double) < 0.875
+                        Case decimalnum < 0.875
                             wholenum = "13"
-                        Case CType(decimalnum, Double) < 0.9375
+                        Case decimalnum < 0.9375
                             wholenum = "14"
-                        Case CType(decimalnum, Double) < 1.0
+                        Case decimalnum < 1.0
                             wholenum = "15"
                         Case Else
                             wholenum = String.Empty
                     End Select
                 Else
                     Select Case True
-                        Case CType(decimalnum, Double) < 0.25
+                        Case decimalnum < 0.25
                             wholenum = ""
-                        Case CType(decimalnum, Double) < 0.5
+                        Case decimalnum < 0.5
                             wholenum = "1/4"
-                        Case CType(decimalnum, Double) < 0.75
+                        Case decimalnum < 0.75
                             wholenum = "1/2"
-                        Case CType(decimalnum, Double) < 1.0
+                        Case decimalnum < 1.0
                             wholenum = "3/4"
                         Case Else
                             wholenum = String.Empty
@@ -262,21 +262,21 @@ Partial Public Class CertificationSummary
                 End If
             Else
                 Select Case True
-                    Case CType(decimalnum, Double) < 0.125
+                    Case decimalnum < 0.125
                         wholenum = ""
-                    Case CType(decimalnum, Double) < 0.25
+                    Case decimalnum < 0.25
                         wholenum = "1/8"
-                    Case CType(decimalnum, Double) < 0.375
+                    Case decimalnum < 0.375
                         wholenum = "1/4"
-                    Case CType(decimalnum, Double) < 0.5
+                    Case decimalnum < 0.5
                         wholenum = "3/8"
-                    Case CType(decimalnum, Double) < 0.625
+                    Case decimalnum < 0.625
                         wholenum = "2/4"
-                    Case CType(decimalnum, Double) < 0.75
+                    Case decimalnum < 0.75
                         wholenum = "5/8"
-                    Case CType(decimalnum, Double) < 0.875
+                    Case decimalnum < 0.875
                         wholenum = "3/4"
-                    Case CType(decimalnum, Double) < 1.0
+                    Case decimalnum < 1.0
                         wholenum = "7/8"
                     Case Else
                         wholenum = String.Empty

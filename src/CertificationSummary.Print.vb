@@ -101,7 +101,6 @@ Partial Public Class CertificationSummary
 
     Private Sub PrintDocument_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs) Handles _printDocument.QueryPageSettings
         Dim marginForAllPages As Margins
-        Dim sideMargin As Integer
 
         ' Margins are in hundredths of an inch: 75 is 0.75 in at top and bottom, and 60 and 65 are
         ' 0.6 and 0.65 in.
@@ -323,21 +322,17 @@ Partial Public Class CertificationSummary
     Private Sub IncrementPage(ByVal sender As Object, ByVal e As Printing.PrintPageEventArgs, ByRef yPosition As Single, ByVal endSection As Boolean)
 
         Dim currPosition As Single = 1
-        Dim currPage As Single = 1
 
-        Dim leftMargin, topMargin, HeaderXPos, HeaderYPos, FooterYPos, FooterWidth, BottomMargin, FooterXPos, FooterScaleXPos, FooterScaleYPos As Single
+        Dim leftMargin, topMargin, FooterYPos, FooterXPos, FooterScaleXPos, FooterScaleYPos As Single
         Dim scaleHeight, scaleWidth, FooterScaleWidth As Single
         Dim captionFont As Font
 
         leftMargin = e.MarginBounds.Left / 100
         topMargin = e.MarginBounds.Top / 100
 
-        HeaderXPos = 0
-        HeaderYPos = 0
         scaleHeight = 0.75
         scaleWidth = 0.75
 
-        BottomMargin = e.MarginBounds.Top / 100 + e.MarginBounds.Height / 100 - 1
         ' With 0.75 in top and bottom margins on an 11 in page, MarginBounds.Height is 950. That
         ' puts the page number at 10.0 in and the footer image at 9.5 in.
         FooterYPos = e.MarginBounds.Height / 100 + 0.5

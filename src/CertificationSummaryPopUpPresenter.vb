@@ -215,9 +215,7 @@ Public WriteOnly Property SystemParmService() As TALMEBEX.SystemParameterControl
                     snapshot = _dataModule.GetCertificationSnapshotByFamilyMemberId(CurrentFamilyMember.ID, selectedCert)
 
                     selectedCert.CertificationSnapshot = snapshot
-                    ' The cast expects a List(Of cCertificationSnapshot); any other list type
-                    ' throws.
-                    CType(Me._dataModule.BenefitFamilyDatasetEntity.cCertificationSnapshotList, List(Of cCertificationSnapshot)).Add(snapshot)
+                    Me._dataModule.BenefitFamilyDatasetEntity.cCertificationSnapshotList.Add(snapshot)
 
                 End If
             Else
