@@ -31,14 +31,8 @@ Partial Public Class Certification
     Private _intialise As Boolean = False
     Private _reinstate As Boolean = False
     Private _oldActiveStatus As Boolean = False
-    ''' <summary>
-    ''' Starts True, so validation counts as passed until a check sets it otherwise.
-    ''' </summary>
     Private _validationResult As Boolean = True
     Private _readOnlySecurity As Boolean = False
-    ''' <summary>
-    ''' Starts as an empty string rather than Nothing.
-    ''' </summary>
     Private _certCategoryData As String = String.Empty
 
 
@@ -65,10 +59,6 @@ Partial Public Class Certification
 
     End Sub
 
-    ''' <summary>
-    ''' Keyed by Guid with DateTimeOffset values. It starts as Nothing until it is assigned, so
-    ''' reading entries before then fails.
-    ''' </summary>
     Private Property WICStatusWithCertificationTermEffectiveDate() As Dictionary(Of Guid, DateTimeOffset)
     Private _closing As Boolean = False
 

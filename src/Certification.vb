@@ -18,23 +18,15 @@ Partial Public Class Certification
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        ' components stays Nothing when the designer added no container-owned components, and
-        ' these are released only on an explicit Dispose, never from finalization.
         If disposing AndAlso components IsNot Nothing Then
             components.Dispose()
         End If
-        ' The base form is disposed on every call, even when disposing is False or no components
-        ' were created, so its cleanup never depends on the guard above.
         MyBase.Dispose(disposing)
     End Sub
 
     'Required by the Windows Form Designer
     Private components As System.ComponentModel.IContainer
 
-    ''' <summary>
-    ''' Handles clauses bind through these WithEvents fields, so assigning a new control to one
-    ''' moves its handlers to the new instance and detaches them from the old one.
-    ''' </summary>
     Friend WithEvents btnCertify As System.Windows.Forms.Button
     Friend WithEvents btnSummary As System.Windows.Forms.Button
     Friend WithEvents btnFulfillProv As System.Windows.Forms.Button
@@ -84,10 +76,6 @@ Partial Public Class Certification
     Friend WithEvents lblCertCategoryData As System.Windows.Forms.Label
     Friend WithEvents lblCertCategory As System.Windows.Forms.Label
 
-    ''' <summary>
-    ''' Until assigned, these DateTime fields hold DateTime.MinValue rather than an empty value, so
-    ''' an unset date has to be tested against MinValue.
-    ''' </summary>
     Private _certEndDate As DateTime
     Private _certTermEffDt As DateTime
     Private _certTermReinstate As DateTime
@@ -97,9 +85,6 @@ Partial Public Class Certification
     Private _presenter As CertificationPresenter
     Private _itemIndex As Integer
     Private _curr As Integer
-    ''' <summary>
-    ''' This starts as Nothing until assigned, so reads must allow for Nothing as well as text.
-    ''' </summary>
     Private _applicationType As String
     Private _lastModifiedControlName As String
     Private _provisionallyCertified As Boolean

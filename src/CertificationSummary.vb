@@ -36,10 +36,6 @@ Partial Public Class CertificationSummary
     Friend WithEvents grpFoodPackage As System.Windows.Forms.GroupBox
     Friend WithEvents lblFoodPackageData As System.Windows.Forms.Label
     Friend WithEvents lblFoodPackage As System.Windows.Forms.Label
-    ''' <summary>
-    ''' Also WithEvents, so any Handles clause on this BindingSource follows whichever instance the
-    ''' field holds at the time.
-    ''' </summary>
     Friend WithEvents bsCertificationSnapshot As System.Windows.Forms.BindingSource
     ''' <summary>
     ''' PrintDocument raises PrintPage once per page and stops when a handler leaves HasMorePages
@@ -61,56 +57,25 @@ Partial Public Class CertificationSummary
     Friend WithEvents lblResidencyDateData As System.Windows.Forms.Label
     Friend WithEvents lblStateData As System.Windows.Forms.Label
 
-    ''' <summary>
-    ''' This field holds Nothing until a presenter is assigned, so any member call through it before
-    ''' then raises NullReferenceException.
-    ''' </summary>
     Private _presenter As CertificationSummaryPopUpPresenter
 
-    ''' <summary>
-    ''' Dim at class level declares a Private field, the same as the Private fields declared further
-    ''' down.
-    ''' </summary>
     Dim oStringFormat As StringFormat
     Dim oStringFormatComboBox As StringFormat
     Dim oButton As Button
     Dim oCheckbox As CheckBox
     Dim oComboBox As ComboBox
 
-    ''' <summary>
-    ''' These counters are Short, so they hold only -32768 to 32767. Under Visual Basic's default
-    ''' overflow checking, a result such as 32767 + 1 stored back into one of them raises an
-    ''' OverflowException rather than wrapping to -32768. Widen the type before letting any of them
-    ''' count past that range.
-    ''' </summary>
     Dim nTotalWidth As Short
     Dim nRowPos As Short
-    ''' <summary>
-    ''' A Boolean field starts as False until it is assigned.
-    ''' </summary>
     Dim NewPage As Boolean
     Dim nPageNo As Short
     Dim nRowsPerPage As Integer
-    ''' <summary>
-    ''' These String fields start as Nothing, not as an empty string, until they are assigned.
-    ''' </summary>
     Dim _age As String
     Dim _gaAge As String
     Dim _ageInMonths As Integer
-    ''' <summary>
-    ''' A Hashtable rejects a Nothing key with ArgumentNullException. Calling Add with a key already
-    ''' present throws ArgumentException, while assigning through the indexer replaces the old value
-    ''' silently. The field starts as Nothing, so any lookup before it is assigned throws
-    ''' NullReferenceException.
-    ''' </summary>
     Private _hshPrinted As Hashtable
     Private _currfour As Integer
 
-    ''' <summary>
-    ''' Also a Short, so the same limit of 32767 and the same OverflowException apply. Integer
-    ''' fields nearby such as tmpinf and totalPage reach 2147483647, so mixing them in one
-    ''' expression widens to Integer, and storing the result back here narrows it again.
-    ''' </summary>
     Private iVal As Short
     Dim tmpinf As Integer
     Private _currinfant As Integer
