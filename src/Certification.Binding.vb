@@ -205,12 +205,10 @@ Partial Public Class Certification
         Dim applicationType As String = String.Empty
         Dim hst As Hashtable = New Hashtable
         Dim tempApplication As New cApplication
-        Dim applicationGuid As Guid
 
         'find the applicationID for the selected CertificationRecord is 
         If bsAllCertification.Current IsNot Nothing Then
-            applicationGuid = CType(bsAllCertification.Current, cCertification).App_ID
-            hst.Add("ID", applicationGuid)
+            hst.Add("ID", CType(bsAllCertification.Current, cCertification).App_ID)
             tempApplication = Me._presenter.participant.cApplicationList.FindFirstInTheList(hst)
 
             If tempApplication IsNot Nothing Then

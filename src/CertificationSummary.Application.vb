@@ -11,16 +11,14 @@ Partial Public Class CertificationSummary
 
 #Region " Public Methods "
     Public Function GetApplication(ByVal cert As cCertification) As cApplication
-        Dim c As Guid
         Dim col As Hashtable = New Hashtable
         ' Returned unchanged when cert is Nothing, so callers get an empty application instead of
         ' Nothing.
         Dim TestApp As cApplication = New cApplication
 
         If cert IsNot Nothing Then
-            c = cert.App_ID
             ' The search criteria pair the "ID" key with the certification's App_ID.
-            col.Add("ID", c)
+            col.Add("ID", cert.App_ID)
             TestApp = _presenter.CurrentParticipant.cApplicationList.FindFirstInTheList(col)
         End If
 
